@@ -1,0 +1,15 @@
+''' <summary>
+''' Empty page; the designer adds no controls, so it shows nothing.
+''' </summary>
+Public Class ColorPropertyPage
+
+    Public Sub New()
+
+        ' この呼び出しは、Windows フォーム デザイナで必要です。
+        InitializeComponent()
+
+        ' InitializeComponent() 呼び出しの後で初期化を追加します。
+
+    End Sub
+
+End Class

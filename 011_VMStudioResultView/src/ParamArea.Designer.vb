@@ -1,0 +1,29 @@
+Partial Class ParamArea
+    Inherits ParamBase
+
+    'UserControl は Dispose をオーバーライドしてコンポーネント一覧をクリーンアップします。
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Windows フォーム デザイナで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
+    'Windows フォーム デザイナを使用して変更できます。  
+    'コード エディタを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        '
+        'ParamArea
+        '
+        Me.Name = "ParamArea"
+        Me.Size = New System.Drawing.Size(552, 372)
+
+    End Sub
+
+End Class
