@@ -14,7 +14,7 @@ Public Class LayerSetting
     Protected m_dataLabelFormat As DataLabelFormat
     Protected m_dataLabelLocation As DataLabelLocation = DataLabelLocation.Top
     Protected m_dataLabelTransparency As Single
-    Protected m_markerColor As Color = LayerSettingBase.getColor(FillColorTable)
+    Protected m_markerColor As Color = getColor(FillColorTable)
     Protected m_showMarker As Boolean = False
     Protected m_markerStyle As MarkerStyle = MarkerStyle.Cylinder
     ''' <summary>
@@ -25,7 +25,7 @@ Public Class LayerSetting
     Protected m_markerTransPercent As Single = 10.0F
     Protected m_borderPattern As BorderPattern = BorderPattern.Solid
     Protected m_borderWidth As Integer = 1
-    Protected m_borderColor As Color = LayerSettingBase.getColor(BorderColorTable)
+    Protected m_borderColor As Color = getColor(BorderColorTable)
 
     Public Shared ReadOnly Key_LayerXAxis As String = "XAxis"
     Public Shared ReadOnly Key_LayerYAxis As String = "YAxis"

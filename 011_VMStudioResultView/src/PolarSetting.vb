@@ -63,7 +63,7 @@ Public Class PolarSetting
 #End Region
 
 #Region "レイヤープロパティの書込み"
-  Public Overrides Function WritePropertyToLayer(ByVal layer As SurfaceMesher.BLayer) As Boolean
+  Public Overrides Function WritePropertyToLayer(ByVal layer As BLayer) As Boolean
     MyBase.WritePropertyToLayer(layer)
 
     ' Keys set here overwrite any entries of the same name, including ones written by the base
@@ -84,7 +84,7 @@ Public Class PolarSetting
   '' <summary>
   '' プロパティリストからプロパティを読み込みます
   '' </summary>
-  Public Overrides Function FillPropertyFromLayer(ByVal layer As SurfaceMesher.BLayer) As Boolean
+  Public Overrides Function FillPropertyFromLayer(ByVal layer As BLayer) As Boolean
 
     'ベースの設定を読み込みます
     If MyBase.FillPropertyFromLayer(layer) = False Then

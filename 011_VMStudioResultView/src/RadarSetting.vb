@@ -45,7 +45,7 @@ Public Class RadarSetting
   ' レイヤープロパティの読込み書込み
 
 #Region " レイヤープロパティの書込み"
-  Public Overrides Function WritePropertyToLayer(ByVal layer As SurfaceMesher.BLayer) As Boolean
+  Public Overrides Function WritePropertyToLayer(ByVal layer As BLayer) As Boolean
     MyBase.WritePropertyToLayer(layer)
 
     Dim hTable As Hashtable = layer.propList
@@ -58,7 +58,7 @@ Public Class RadarSetting
 #End Region
 
 #Region " レイヤープロパティの読込み"
-  Public Overrides Function FillPropertyFromLayer(ByVal layer As SurfaceMesher.BLayer) As Boolean
+  Public Overrides Function FillPropertyFromLayer(ByVal layer As BLayer) As Boolean
     If MyBase.FillPropertyFromLayer(layer) = False Then Return False
 
     ' ハッシュテーブルから該当するキーの値を取得する

@@ -27,7 +27,7 @@ Public Class ScatterSetting
 #End Region
 
 #Region "レイヤープロパティの書込み"
-  Public Overrides Function WritePropertyToLayer(ByVal layer As SurfaceMesher.BLayer) As Boolean
+  Public Overrides Function WritePropertyToLayer(ByVal layer As BLayer) As Boolean
     MyBase.WritePropertyToLayer(layer)
 
     Dim hTable As Hashtable = layer.propList
@@ -42,7 +42,7 @@ Public Class ScatterSetting
   '' <summary>
   '' プロパティリストからプロパティを読み込みます
   '' </summary>
-  Public Overrides Function FillPropertyFromLayer(ByVal layer As SurfaceMesher.BLayer) As Boolean
+  Public Overrides Function FillPropertyFromLayer(ByVal layer As BLayer) As Boolean
 
     'ベースの設定を読み込みます
     If MyBase.FillPropertyFromLayer(layer) = False Then Return False

@@ -1,5 +1,5 @@
 Imports VMStudio.ResultView
-Namespace Global.SeltaRo.ResultView
+Namespace Global.VMStudio.ResultView
 Partial Class BubblePropertyPage
     Inherits System.Windows.Forms.UserControl
 

@@ -4,7 +4,7 @@ Option Explicit On
 Imports VMStudio.ResultView
 Imports Infragistics.Win
 
-Namespace Global.SeltaRo.ResultView
+Namespace Global.VMStudio.ResultView
 Partial Public Class BubblePropertyPage
     Inherits System.Windows.Forms.UserControl
 

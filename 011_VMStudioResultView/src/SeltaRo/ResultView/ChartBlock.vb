@@ -7,7 +7,7 @@ Imports System.ComponentModel
 Imports System.Xml.Serialization
 Imports System.Drawing
 
-Namespace Global.SeltaRo.ResultView
+Namespace Global.VMStudio.ResultView
 <Serializable()> Public Class ChartBlock
     Implements IDisposable
     Public Event Activate As EventHandler

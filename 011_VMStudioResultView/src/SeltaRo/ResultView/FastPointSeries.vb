@@ -6,7 +6,7 @@ Imports Nevron.Standard
 Imports Nevron.GraphicsCore
 Imports Nevron.Utility
 
-Namespace Global.SeltaRo.ResultView
+Namespace Global.VMStudio.ResultView
 	''' <summary>
 	''' Point series. A Z column adds a 3D axis, a V column gives labels, and a W column colours
 	''' each point by category.

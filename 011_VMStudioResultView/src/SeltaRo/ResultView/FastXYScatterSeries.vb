@@ -6,9 +6,9 @@ Imports Nevron.Standard
 Imports Nevron.Utility
 Imports Nevron.GraphicsCore
 
-Imports SeltaRo.ResultView.BaseSetting
+Imports VMStudio.ResultView.BaseSetting
 
-Namespace Global.SeltaRo.ResultView
+Namespace Global.VMStudio.ResultView
 	''' <summary>
 	''' Base for scatter series that are drawn step by step. SetData keeps the source columns in the
 	''' oneCol_* arrays and leaves the chart values empty, so the points are added later, step by

@@ -2,7 +2,7 @@ Imports VMStudio.ResultView
 Imports Nevron.GraphicsCore
 Imports Nevron.NChart
 Imports Nevron.NChartCore
-Namespace Global.SeltaRo.ResultView
+Namespace Global.VMStudio.ResultView
 
 ''' <summary>
 ''' Holds one chart layer's settings: its index, its group index, the chart type and six data column

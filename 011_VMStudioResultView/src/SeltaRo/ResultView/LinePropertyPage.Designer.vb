@@ -1,5 +1,5 @@
 Imports VMStudio.ResultView
-Namespace Global.SeltaRo.ResultView
+Namespace Global.VMStudio.ResultView
 Partial Class LinePropertyPage
     Inherits System.Windows.Forms.UserControl
 

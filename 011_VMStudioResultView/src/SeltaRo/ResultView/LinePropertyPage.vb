@@ -1,5 +1,5 @@
 Imports VMStudio.ResultView
-Namespace Global.SeltaRo.ResultView
+Namespace Global.VMStudio.ResultView
 Partial Public Class LinePropertyPage
 
     Public Sub New(ByVal lineSetting As LineSetting)

@@ -4,7 +4,7 @@ Imports Nevron.GraphicsCore
 Imports Infragistics.Win.UltraWinEditors
 Imports System.ComponentModel
 
-Namespace Global.SeltaRo.ResultView
+Namespace Global.VMStudio.ResultView
 
 #Region "PolarSeries"
 ''' <summary>

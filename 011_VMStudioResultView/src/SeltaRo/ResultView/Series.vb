@@ -3,7 +3,7 @@ Imports Nevron.NChart
 Imports System.ComponentModel
 Imports Nevron.GraphicsCore
 
-Namespace Global.SeltaRo.ResultView
+Namespace Global.VMStudio.ResultView
 
 #Region "ChartSeries"
 ''' <summary>
