@@ -118,6 +118,24 @@ Namespace Global.Nevron.NChart
     End Class
 
     Public Class NLegend
+        Public Property Mode As LegendMode
+        Public Property HorzAlign As HorzAlign
+        Public Property VertAlign As VertAlign
+        Public Property HorizontalMargin As Single
+        Public Property VerticalMargin As Single
+        Public ReadOnly Property Header As New NLabel
+        Public ReadOnly Property Border As New NLineProperties
+        Public ReadOnly Property GridLines As New NLegendGridLines
+        Public ReadOnly Property Data As New NLegendData
+    End Class
+
+    Public Class NLegendGridLines
+        Public Property Visible As Boolean
+        Public Property Color As Color = Color.Black
+    End Class
+
+    Public Class NLegendData
+        Public ReadOnly Property Items As New NLegendDataItemCollection
     End Class
 
     Public Class NLegendCollection
@@ -505,6 +523,11 @@ Namespace Global.Nevron.NChart
         Cone
         InvertedCone
         Ellipse
+    End Enum
+
+    Public Enum LegendMode
+        Disabled
+        Manual
     End Enum
 
     Public Enum PredefinedChartStyle
