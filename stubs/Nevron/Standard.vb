@@ -19,8 +19,23 @@ Namespace Global.Nevron.Standard
         End Sub
     End Class
 
+    ' Fill effects per data point: reading point i gives its effect, made when first asked for.
     Public Class NFillEffectCollection
         Inherits List(Of NFillEffect)
+        Default Public Shadows Property Item(ByVal index As Integer) As NFillEffect
+            Get
+                While Count <= index
+                    Add(New NFillEffect)
+                End While
+                Return MyBase.Item(index)
+            End Get
+            Set(ByVal value As NFillEffect)
+                While Count <= index
+                    Add(New NFillEffect)
+                End While
+                MyBase.Item(index) = value
+            End Set
+        End Property
     End Class
 
     Public Class NTextProperties
