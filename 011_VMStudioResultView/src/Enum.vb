@@ -348,6 +348,7 @@ Public Enum ChartAxisTextLayout As Integer
     TiltedDescending    '斜め(下向き)
     Staggered2          '交互（２行）
     Staggered3          '交互（３行）
+    Axis                '軸に沿う
 End Enum
 ''' <summary>
 ''' When ChartAxis places axis titles, any value other than Vertical or HorizontalLeft is
@@ -357,6 +358,7 @@ Public Enum PredefinedChartStyle As Integer
     Vertical            '縦
     HorizontalLeft      '横:左
     HorizontalRight     '横:右
+    ParallelAxis        '平行軸
 End Enum
 #End Region
 

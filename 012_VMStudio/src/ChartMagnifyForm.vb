@@ -85,27 +85,27 @@ Public Class ChartMagnifyForm
             ' Initialisation runs under pan mode, then the viewer's own mode is put back, so
             ' opening this window leaves the mode unchanged.
             orgMouseMode = cv.MouseMode
-            cv.MouseMode = ChartMouseMode.MOUSE_PAN
+            cv.MouseMode = ChartMouseMode.Offset
             cv.InitMouseOperation()
             cv.MouseMode = orgMouseMode
 
             ' ボタンを設定
             Select Case orgMouseMode
-                Case ChartMouseMode.MOUSE_PAN
-                    newMouseMode = ChartToolBar.CustomIcon.MOUSE_PAN
-                Case ChartMouseMode.MOUSE_ZOOM_XY
-                    newMouseMode = ChartToolBar.CustomIcon.MOUSE_ZOOM_XY
-                Case ChartMouseMode.MOUSE_ZOOM_X
-                    newMouseMode = ChartToolBar.CustomIcon.MOUSE_ZOOM_X
-                Case ChartMouseMode.MOUSE_ZOOM_Y
-                    newMouseMode = ChartToolBar.CustomIcon.MOUSE_ZOOM_Y
-                Case ChartMouseMode.MOUSE_ZOOM_HV
-                    newMouseMode = ChartToolBar.CustomIcon.MOUSE_ZOOM_HV
-                Case ChartMouseMode.MOUSE_ALLATIONEER
-                    newMouseMode = ChartToolBar.CustomIcon.MOUSE_ALLATIONEER
+                Case ChartMouseMode.Offset
+                    newMouseMode = ChartToolBar.CustomIcon.MoveView
+                Case ChartMouseMode.DataZoom
+                    newMouseMode = ChartToolBar.CustomIcon.ZoomUp
+                Case ChartMouseMode.Zoom
+                    newMouseMode = ChartToolBar.CustomIcon.ZoomView
+                Case ChartMouseMode.DataSelect
+                    newMouseMode = ChartToolBar.CustomIcon.DataSelect
+                Case ChartMouseMode.TrackBall
+                    newMouseMode = ChartToolBar.CustomIcon.RotateView
+                Case ChartMouseMode.CursorMode
+                    newMouseMode = ChartToolBar.CustomIcon.NormalCursor
                 ' Modes without a matching button show the pan button.
                 Case Else
-                    newMouseMode = ChartToolBar.CustomIcon.MOUSE_PAN
+                    newMouseMode = ChartToolBar.CustomIcon.MoveView
             End Select
             m_toolbar.SetPushedState(newMouseMode)
 
@@ -175,7 +175,7 @@ Public Class ChartMagnifyForm
         Dim v As ChartViewer
 
         v = m_chart
-        v.SaveToImageFile("C:\Documents and Settings\K.Tanaka\デスクトップ\Test\aaa.png", ChartViewer.ViewerPixelFormat.AUTO_CONDITION, System.Drawing.Imaging.ImageFormat.Png, 100, False)
+        v.SaveToImageFile("C:\Documents and Settings\K.Tanaka\デスクトップ\Test\aaa.png", ChartViewer.ViewerPixelFormat.Format32bpp, System.Drawing.Imaging.ImageFormat.Png, 100, False)
     End Sub
 
 #End Region

@@ -79,8 +79,8 @@ Public Class ResultViewer
         ' チャート用ツールバー作成
         Dim toolbar As New ChartToolBar()
         toolbar.AddCustomButton(ChartToolBar.CustomIcon.None, ToolBarButtonStyle.PushButton, "")
-        m_dataAreaVisibleButton = toolbar.AddCustomButton(ChartToolBar.CustomIcon.DataAreaVisible, ToolBarButtonStyle.PushButton, "データシート表示")
-        m_infoCopyButton = toolbar.AddCustomButton(ChartToolBar.CustomIcon.InfoCopy, ToolBarButtonStyle.PushButton, "情報コピー")
+        m_dataAreaVisibleButton = toolbar.AddCustomButton(ChartToolBar.CustomIcon.SettingBack, ToolBarButtonStyle.PushButton, "データシート表示")
+        m_infoCopyButton = toolbar.AddCustomButton(ChartToolBar.CustomIcon.Info, ToolBarButtonStyle.PushButton, "情報コピー")
         m_toolbar = toolbar
         initializeToolBar(m_toolbar)
         ' チャート表示領域構築
@@ -339,7 +339,7 @@ Public Class ResultViewer
             End If
         End If
 
-        m_cvc.Plot(paramFilePath, chartName, vInfo.body, m_chartParams)
+        Return m_cvc.Plot(paramFilePath, chartName, vInfo.body, m_chartParams)
 
     End Function
 
@@ -594,19 +594,19 @@ Public Class ResultViewer
         ' must equal its icon value.
         iconInfo = e.Button.ImageIndex
         Select Case iconInfo
-            Case ChartToolBar.CustomIcon.DataAreaVisible
+            Case ChartToolBar.CustomIcon.SettingBack
                 If e.Button.Pushed Then
                     ChangeViewMode(ViewMode.showOnlyChart)
                 Else
                     ChangeViewMode(ViewMode.showBoth)
                 End If
-            Case ChartToolBar.CustomIcon.InfoCopy
+            Case ChartToolBar.CustomIcon.Info
                 Dim chart As ChartViewer = m_cvc.CurrentChart
                 If chart Is Nothing Then
                     Return
                 End If
                 Dim str As String
-                str = chart.GetParameter()
+                str = chart.GetParameter(1, Nothing)
                 ' Passing True keeps the text on the clipboard after the application exits.
                 Clipboard.SetDataObject(str, True)
                 e.Button.Pushed = False

@@ -300,7 +300,7 @@ Public Class frmResultForm
             infoChart = CType(infoChartArrayList(CInt(viewer_no)), VMStudio.ResultView.ChartViewer)
             ' The image number is the list index plus one, so numbering starts at 1.
             infoChart.SaveToImageFile(imgFilePrefix & ".graphResult" & (viewer_no + 1) & ".bmp", _
-                                      ChartViewer.ViewerPixelFormat.Format32bppRgb, ImageFormat.Bmp, _
+                                      ChartViewer.ViewerPixelFormat.Format32bpp, ImageFormat.Bmp, _
                                       100, False)
         Next
     End Sub
