@@ -79,6 +79,28 @@ Namespace Infragistics.Win.UltraWinGrid
         Inherits CancelEventArgs
     End Class
 
+    ' Parts of grid rows that creation filters look for.
+    Public Class GroupByRowExpansionIndicatorUIElement
+        Inherits UIElement
+        Public Sub New(ByVal parent As UIElement)
+            MyBase.New(parent)
+        End Sub
+    End Class
+
+    Public Class GroupByRowDescriptionUIElement
+        Inherits UIElement
+        Public Sub New(ByVal parent As UIElement)
+            MyBase.New(parent)
+        End Sub
+    End Class
+
+    Public Class RowAutoPreviewUIElement
+        Inherits UIElement
+        Public Sub New(ByVal parent As UIElement)
+            MyBase.New(parent)
+        End Sub
+    End Class
+
     Public Class ColumnHeader
         Private ReadOnly m_column As UltraGridColumn
         Private m_caption As String
