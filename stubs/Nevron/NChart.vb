@@ -20,7 +20,8 @@ Namespace Global.Nevron.NChart
 
         Public Sub New()
             For Each a As StandardAxis In [Enum].GetValues(GetType(StandardAxis))
-                Axes.Add(New NAxis With {.AxisId = a})
+                Axes.Add(If(a = StandardAxis.Radar, New NRadarAxis, New NAxis))
+                Axes(Axes.Count - 1).AxisId = a
             Next
         End Sub
 
@@ -431,7 +432,7 @@ Namespace Global.Nevron.NChart
         Public Property DrawFlat As Boolean
         Public Property SmoothPalette As Boolean
         Public Property AutomaticPalette As Boolean = True
-        Public Property Palette As NPalette
+        Public Property Palette As New NPalette
         Public Property PaletteFrame As Boolean
         Public ReadOnly Property Data As New NMeshSurfaceData
         Public ReadOnly Property FillEffect As New NFillEffect
