@@ -2,16 +2,12 @@
 ' 011_VMStudioResultView uses, holding what the code sets. No rendering.
 Namespace Global.Nevron.GraphicsCore
 
-    Public Class NVector
-        Public Property X As Single
-        Public Property Y As Single
-        Public Property Z As Single
-        Public Sub New()
-        End Sub
-        Public Sub New(ByVal x As Single, ByVal y As Single, ByVal z As Single)
-            Me.X = x : Me.Y = y : Me.Z = z
-        End Sub
-    End Class
+    ' A value: ChartViewer uses its NVector fields without creating them.
+    Public Structure NVector
+        Public X As Single
+        Public Y As Single
+        Public Z As Single
+    End Structure
 
     Public Class NLineProperties
         Public Property Color As Color = Color.Black

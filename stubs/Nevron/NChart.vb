@@ -30,10 +30,15 @@ Namespace Global.Nevron.NChart
             Return _walls(type)
         End Function
 
-        ' No projection is drawn: a client point maps to the model plane as it is.
-        Public Function MapClientPointToModelPlane(ByVal x As NAxis, ByVal y As NAxis, ByVal z As NAxis, ByVal depth As Single, ByVal client As Point, ByVal result As NVector) As Boolean
-            result.X = client.X
-            result.Y = client.Y
+        Friend Property Owner As NChartControl
+
+        ' The chart is taken as flat over its Margins (percent of the control): a client point
+        ' maps to the fraction of the plot area from the left and from the bottom.
+        Public Function MapClientPointToModelPlane(ByVal x As NAxis, ByVal y As NAxis, ByVal z As NAxis, ByVal depth As Single, ByVal client As Point, ByRef result As NVector) As Boolean
+            If Owner Is Nothing OrElse Margins.Width = 0 OrElse Margins.Height = 0 Then Return False
+            Dim p As PointF = Owner.ToPercent(client.X, client.Y)
+            result.X = (p.X - Margins.Left) / Margins.Width
+            result.Y = (Margins.Bottom - p.Y) / Margins.Height
             result.Z = depth
             Return True
         End Function
@@ -54,8 +59,12 @@ Namespace Global.Nevron.NChart
     Public Class NChartCollection
         Inherits List(Of NChart)
         Public Property ActiveChart As Integer
+        Private ReadOnly _owner As NChartControl
+        Friend Sub New(ByVal owner As NChartControl)
+            _owner = owner
+        End Sub
         Public Overloads Function Add() As NChart
-            Dim c As New NChart
+            Dim c As New NChart With {.Owner = _owner}
             Add(c)
             Return c
         End Function
@@ -103,9 +112,11 @@ Namespace Global.Nevron.NChart
             TextLayout = layout
         End Sub
 
-        ' Nothing is projected: model and scale coordinates coincide.
+        ' A model value is the fraction of the axis length; the scale runs linearly from Min to Max.
         Public Function ConvertModelToScaleCoordinate(ByVal modelValue As Single, ByVal clampToRuler As Boolean) As Single
-            Return modelValue
+            Dim sc As NScale = If(ScaleMode = AxisScaleMode.Logarithmic, LogarithmicScale, NumericScale)
+            If clampToRuler Then modelValue = Math.Min(1, Math.Max(0, modelValue))
+            Return CSng(sc.Min + modelValue * (sc.Max - sc.Min))
         End Function
     End Class
 
@@ -479,9 +490,13 @@ Namespace Global.Nevron.NChart
         Public Property Y As Integer
     End Class
 
+    ' NChartControl raises BeginDrag when a mouse button goes down over it.
     Public Class NChartMouseTool
         Inherits NInteractivityOperation
         Public Event BeginDrag As EventHandler
+        Friend Sub OnBeginDrag(ByVal e As NDragEventArgs)
+            RaiseEvent BeginDrag(Me, e)
+        End Sub
         Public Sub CancelOperation()
         End Sub
     End Class
