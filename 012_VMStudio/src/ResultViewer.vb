@@ -78,7 +78,7 @@ Public Class ResultViewer
 
         ' チャート用ツールバー作成
         Dim toolbar As New ChartToolBar()
-        toolbar.AddCustomButton(ChartToolBar.CustomIcon.None, ToolBarButtonStyle.PushButton, "")
+        toolbar.AddCustomButton(ChartToolBar.CustomIcon.Separator, ToolBarButtonStyle.PushButton, "")
         m_dataAreaVisibleButton = toolbar.AddCustomButton(ChartToolBar.CustomIcon.SettingBack, ToolBarButtonStyle.PushButton, "データシート表示")
         m_infoCopyButton = toolbar.AddCustomButton(ChartToolBar.CustomIcon.Info, ToolBarButtonStyle.PushButton, "情報コピー")
         m_toolbar = toolbar
