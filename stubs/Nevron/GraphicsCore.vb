@@ -15,10 +15,14 @@ Namespace Global.Nevron.GraphicsCore
         Public Property Pattern As LinePattern
     End Class
 
-    ' Numbers as the project's OptionDialog casts them; SoftTopLeft is ChartBlock's default.
+    ' The numbers OptionDialog offers (none, soft, shiny, metallic, several lights), named so the
+    ' settings XML can hold each; SoftTopLeft is ChartBlock's default.
     Public Enum LightScheme
         None = 0
         SoftTopLeft = 1
+        ShinyTopRight = 4
+        MetallicLustre = 7
+        MultipleLights = 8
     End Enum
 
     Public Enum HorzAlign
