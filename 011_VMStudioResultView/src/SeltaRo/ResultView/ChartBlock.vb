@@ -19,7 +19,7 @@ Namespace Global.VMStudio.ResultView
     Private _nlabels As NLabelCollection
     Private _nview As NView
     Private _nlegend As NLegend
-    Private _nlightScheme As LightScheme = LightScheme.SoftTopLeft
+    Private _nlightScheme As Nevron.GraphicsCore.LightScheme = Nevron.GraphicsCore.LightScheme.SoftTopLeft
     Private _dataSheet As Object
 
     '--------------properties of visualizer
@@ -134,12 +134,12 @@ Namespace Global.VMStudio.ResultView
         End Set
     End Property
 
-    <DefaultValue(GetType(LightScheme), "SoftTopLeft")> _
-    Public Property LightScheme() As LightScheme
+    <DefaultValue(GetType(Nevron.GraphicsCore.LightScheme), "SoftTopLeft")> _
+    Public Property LightScheme() As Nevron.GraphicsCore.LightScheme
         Get
             Return _nlightScheme
         End Get
-        Set(Value As LightScheme)
+        Set(Value As Nevron.GraphicsCore.LightScheme)
             _nlightScheme = Value
             ' The new scheme reaches the engine only on the next Redraw.
             _changed = True
