@@ -47,7 +47,7 @@ Namespace Infragistics.Win.UltraWinDataSource
 
         Friend Sub New(ByVal band As UltraDataBand, ByVal row As DataRow)
             m_band = band
-            Row = row
+            Me.Row = row
         End Sub
 
         Default Public Property Item(ByVal column As Object) As Object

@@ -236,6 +236,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 While Columns.Count > n + 1
                     Columns.RemoveAt(Columns.Count - 1)
                 End While
+                Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.None
                 Columns(0).Width = 22
                 Columns(0).Visible = bands.Count > 1
                 AutoSizeColumnsMode = If(m_layout.FitsColumns, DataGridViewAutoSizeColumnsMode.Fill, DataGridViewAutoSizeColumnsMode.None)
@@ -268,7 +269,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 PadLine(line)
                 line.Cells(0).ReadOnly = True
                 For k As Integer = 0 To cols.Count - 1
-                    line.Cells(k + 1).ReadOnly = Not r(cols(k)).Editable
+                    line.Cells(k + 1).ReadOnly = Not r(cols(k)).Editable OrElse r(cols(k)).IsCheckBox
                 Next
                 If Not r.Appearance.BackColor.IsEmpty Then line.DefaultCellStyle.BackColor = r.Appearance.BackColor
                 m_shownAt(r) = MyBase.Rows.Add(line)
@@ -390,35 +391,41 @@ Namespace Infragistics.Win.UltraWinGrid
                 Else
                     cell.Value = Convert.ChangeType(v, cell.Column.DataType)
                 End If
+                ShowValue(MyBase.Rows(e.RowIndex).Cells(e.ColumnIndex), cell)
             Catch ex As Exception
                 ' Text the column's type does not take: the cell shows the data again.
+                ShowValue(MyBase.Rows(e.RowIndex).Cells(e.ColumnIndex), cell)
             Finally
                 m_filling = False
             End Try
-            ShowValue(MyBase.Rows(e.RowIndex).Cells(e.ColumnIndex), cell)
         End Sub
 
-        ' CellChange: while the user changes a cell. A check box click is written by the handler
-        ' when it writes the cell's value itself, else by the grid.
+        ' CellChange: while the user changes a cell (the editor's value is not yet written).
         Protected Overrides Sub OnCurrentCellDirtyStateChanged(ByVal e As EventArgs)
             MyBase.OnCurrentCellDirtyStateChanged(e)
-            If m_filling OrElse Not IsCurrentCellDirty Then Return
+            If m_filling OrElse Not IsCurrentCellDirty OrElse ActiveCell Is Nothing Then Return
+            RaiseEvent CellChange(Me, New CellEventArgs(ActiveCell))
+        End Sub
+
+        ' A click or Space on an editable check box: CellChange, then the grid writes the toggled
+        ' value unless the handler wrote the cell itself. (The DataGridView check boxes are
+        ' read-only, so the grid alone toggles them.)
+        Private Sub ToggleCheckBox()
             Dim cell As UltraGridCell = ActiveCell
-            If cell Is Nothing Then Return
-            If TypeOf CurrentCell Is DataGridViewCheckBoxCell Then
-                Dim before As Object = cell.Value
-                RaiseEvent CellChange(Me, New CellEventArgs(cell))
-                If Object.Equals(before, cell.Value) Then
-                    CommitEdit(DataGridViewDataErrorContexts.Commit)
-                Else
-                    CancelEdit()
-                    m_filling = True
-                    ShowValue(CurrentCell, cell)
-                    m_filling = False
-                End If
-            Else
-                RaiseEvent CellChange(Me, New CellEventArgs(cell))
-            End If
+            If cell Is Nothing OrElse Not cell.IsCheckBox OrElse Not cell.Editable Then Return
+            Dim before As Object = cell.Value
+            RaiseEvent CellChange(Me, New CellEventArgs(cell))
+            If Object.Equals(before, cell.Value) Then cell.Value = Not CBool(MyBase.CurrentCell.Value)
+        End Sub
+
+        Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellContentClick(e)
+            If e.RowIndex = CurrentCellAddress.Y AndAlso e.ColumnIndex = CurrentCellAddress.X Then ToggleCheckBox()
+        End Sub
+
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            MyBase.OnKeyDown(e)
+            If e.KeyCode = Keys.Space Then ToggleCheckBox()
         End Sub
 
         Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
