@@ -53,9 +53,22 @@ Namespace Infragistics.Win.UltraWinEditors
             End Set
         End Property
 
+        Private m_value As String = ""
+
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
-            RaiseEvent ValueChanged(Me, e)
+            CheckValue()
+        End Sub
+
+        Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
+            MyBase.OnSelectedIndexChanged(e)
+            CheckValue()
+        End Sub
+
+        Private Sub CheckValue()
+            If Text = m_value Then Return
+            m_value = Text
+            RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
