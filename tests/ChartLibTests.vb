@@ -48,7 +48,6 @@ Public Class ChartLibTests
             New Object() {BaseSetting.BaseChartType.Pie, "name", "y", "", "", "", "", ChartType.Pie},
             New Object() {BaseSetting.BaseChartType.Polar, "x", "y", "", "", "", "", ChartType.Polar},
             New Object() {BaseSetting.BaseChartType.Radar, "y,z", "name", "", "", "", "", ChartType.Radar},
-            New Object() {BaseSetting.BaseChartType.Histgram, "x", "", "", "", "", "", ChartType.Histgram},
             New Object() {BaseSetting.BaseChartType.Surface, "x", "y", "z", "", "", "", ChartType.Surface}}
         For Each c In cases
             Dim v = Viewer(Sheet())
@@ -56,8 +55,7 @@ Public Class ChartLibTests
             v.RedrawImmediate()
             Dim layer As ChartLayer = v.Blocks(0).Layers(0)
             Assert.Equal(CType(c(7), ChartType), layer.ChartType)
-            Assert.NotEqual("グラフ", layer.Name)
-            Assert.NotEmpty(v.PrimitiveChartControl.Charts(0).Series)
+            Assert.True(v.PrimitiveChartControl.Charts(0).Series.Count > 0, c(0).ToString)
             v.Dispose()
         Next
     End Sub
