@@ -116,14 +116,19 @@ Namespace Infragistics.Win.UltraWinTabControl
             End Set
         End Property
 
+        Private m_initializing As Boolean
+
+        ' Not while the designer builds the tabs.
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
-            RaiseEvent ActiveTabChanged(Me, New ActiveTabChangedEventArgs(SelectedTab))
+            If Not m_initializing AndAlso SelectedTab IsNot Nothing Then RaiseEvent ActiveTabChanged(Me, New ActiveTabChangedEventArgs(SelectedTab))
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            m_initializing = True
         End Sub
         Public Sub EndInit() Implements ISupportInitialize.EndInit
+            m_initializing = False
         End Sub
     End Class
 
