@@ -154,7 +154,7 @@ Public Class DataPanelTests
         Dim derived As ctlVmsDataViewer = panel.search_by_name("sales.行選択")
         panel.rename_one_sheet("sales.行選択", "sales")
         Assert.Equal("sales1", derived.dsName)
-        Assert.Contains("出力シート名=sales1", File.ReadAllText(derived.getMyLocalInfoFile(), sjis))
+        Assert.Contains("出力シート名=sales1", File.ReadAllText(derived.getMyLocalInfoFile()))
     End Sub
 
     <Fact>
@@ -239,7 +239,7 @@ Public Class DataPanelTests
     <Fact>
     Public Sub SheetMenu_ChangeTableReopensTheHandlingFromTheRunHistory()
         runRowSelection()
-        Dim info As String = File.ReadAllText(panel.search_by_name("sales.行選択").getMyLocalInfoFile(), sjis)
+        Dim info As String = File.ReadAllText(panel.search_by_name("sales.行選択").getMyLocalInfoFile())
         Assert.Contains("データ操作GUI定義=" & vbCrLf & "$$$start" & vbCrLf & "行選択" & vbCrLf & "入力シート名=sales", info)
         Assert.Contains("必要な列名=" & vbCrLf & "$$$start" & vbCrLf & "sales,kind,文字列" & vbCrLf & "sales,price,実数", info)
         panel.myOperationForm = Nothing
@@ -298,9 +298,12 @@ Public Class DataPanelTests
         Dim ca As clsColAddition = member(form, "m_colAddition")
         ca.conditionTable.Rows(0)("列名") = "total"
         ca.conditionTable.Rows(0)("計算式") = "*a(""qty"")"
+        ' The user clicks into the formula at its start, then double-clicks price in the list.
+        Application.DoEvents()
         Dim grid As DataGridView = ca.colAdditionGrid
-        grid.CurrentCell = grid(1, 0)
-        ca.cellEditRowIndex = 0
+        grid.CurrentCell = grid(2, 0)
+        CType(grid.EditingControl, TextBox).SelectionStart = 0
+        grid.EndEdit()
         ca.dataColNameList.SelectedIndex = 2
         ca.colNameListClick(Nothing, Nothing)
         Assert.Equal("a(""price"")*a(""qty"")", ca.conditionTable.Rows(0)("計算式"))
@@ -342,10 +345,15 @@ Public Class DataPanelTests
     <Fact>
     Public Sub CloseButton_ClosesTheDialogAndTheViewer()
         addSales()
-        Dim form As frm操作指定 = openDialog("sales", 0)
-        click(form, "Button1")
+        ' As when the viewer is shown modally: its closing hides it and keeps it.
+        Dim closeRequests As Integer = 0
+        AddHandler host.FormClosing, Sub(s As Object, e As FormClosingEventArgs)
+                                         closeRequests += 1
+                                         e.Cancel = True
+                                     End Sub
+        click(openDialog("sales", 0), "Button1")
+        Assert.True(closeRequests > 0)
         Assert.Null(panel.myOperationForm)
-        Assert.False(host.Visible)
     End Sub
 #End Region
 End Class

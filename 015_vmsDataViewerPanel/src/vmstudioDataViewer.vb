@@ -170,11 +170,15 @@ Namespace Global.vmstudioDataViewer
                 table.Rows.Add(values)
             Next
             grid.DataSource = table
-            For c As Integer = 0 To grid.Columns.Count - 1
+            lblTitle.Text = dsName()
+        End Sub
+
+        ' Rows keep the file's order, so row i of the grid is row i of the sheet.
+        Private Sub grid_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles grid.DataBindingComplete
+            For c As Integer = 0 To Math.Min(grid.Columns.Count, m_titles.Length) - 1
                 grid.Columns(c).HeaderText = m_titles(c)
                 grid.Columns(c).SortMode = DataGridViewColumnSortMode.NotSortable
             Next
-            lblTitle.Text = dsName()
         End Sub
 #End Region
 

@@ -116,14 +116,19 @@ Namespace Infragistics.Win.UltraWinTabControl
             End Set
         End Property
 
+        ' Not raised while the designer sets the control up (between BeginInit and EndInit).
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
+            If m_initializing Or SelectedTab Is Nothing Then Return
             RaiseEvent ActiveTabChanged(Me, New ActiveTabChangedEventArgs(SelectedTab))
         End Sub
 
+        Private m_initializing As Boolean
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            m_initializing = True
         End Sub
         Public Sub EndInit() Implements ISupportInitialize.EndInit
+            m_initializing = False
         End Sub
     End Class
 
