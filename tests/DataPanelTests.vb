@@ -191,8 +191,13 @@ Public Class DataPanelTests
     End Sub
 
     <Fact>
-    Public Sub OutputDefFile_ListsTheTablesAndTheScriptSheets()
+    Public Sub OnClose_TheGuiParametersAndTheOutputDefFileListTheScriptSheets()
         runRowSelection()
+        Dim cmd As String = "", script As String = ""
+        Dim params As String = panel.GetGuiParameter(2, cmd, script)
+        Assert.StartsWith("viewer(""add_by_script"",vmsViewerNo,2);" & vbCrLf & "viewer(""font"",vmsViewerNo,""sales.行選択"",", cmd)
+        Assert.Equal("sys_proc(2,table.sales,?result.sales.行選択);", script.TrimEnd())
+        Assert.Contains("key=2" & vbCrLf, params)
         Dim lv1 As String = panel.search_by_name("sales.行選択").m_dataSheetPath
         panel.m_outputDefFile = ""
         panel.saveResultDefFile("params", "script")

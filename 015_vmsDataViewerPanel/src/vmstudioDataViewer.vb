@@ -285,6 +285,26 @@ Namespace Global.vmstudioDataViewer
         End Function
 #End Region
 
+#Region "scripts of 011's data tools"
+        ' Runs a script file on the studio's script engine.
+        Public Sub runScript(ByVal scriptFile As String)
+            Dim sysCmd As String = "", sysRoot As String = "", sysTemp As String = ""
+            Global.vmsDataViewerPanel.clsScriptSheet.readSystemInfo(m_systemInfoFile, sysCmd, sysRoot, sysTemp)
+            Global.vmsDataViewerPanel.modOthers.pub_run_script(scriptFile, sysCmd, sysRoot, 5000000)
+        End Sub
+
+        ' A sheet read from a file the engine wrote, outside the panel; finish_proc releases it.
+        Public Function makeNewSheet(ByVal sheetPath As String) As ctlVmsDataViewer
+            Dim sheet As New ctlVmsDataViewer
+            sheet.loadObject(True, sheetPath, "", Path.GetFileNameWithoutExtension(sheetPath), m_systemInfoFile, False, Nothing)
+            Return sheet
+        End Function
+
+        Public Sub finish_proc()
+            before_closed_by_parent()
+        End Sub
+#End Region
+
 #Region "selection"
         Public Property Selected(ByVal i As Integer) As Boolean
             Get
