@@ -170,11 +170,15 @@ Namespace Global.vmstudioDataViewer
                 table.Rows.Add(values)
             Next
             grid.DataSource = table
-            For c As Integer = 0 To grid.Columns.Count - 1
+            lblTitle.Text = dsName()
+        End Sub
+
+        ' Rows keep the file's order, so row i of the grid is row i of the sheet.
+        Private Sub grid_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles grid.DataBindingComplete
+            For c As Integer = 0 To Math.Min(grid.Columns.Count, m_titles.Length) - 1
                 grid.Columns(c).HeaderText = m_titles(c)
                 grid.Columns(c).SortMode = DataGridViewColumnSortMode.NotSortable
             Next
-            lblTitle.Text = dsName()
         End Sub
 #End Region
 
@@ -279,6 +283,26 @@ Namespace Global.vmstudioDataViewer
             stat(2) = stat(2) / col.Length
             Return stat
         End Function
+#End Region
+
+#Region "scripts of 011's data tools"
+        ' Runs a script file on the studio's script engine.
+        Public Sub runScript(ByVal scriptFile As String)
+            Dim sysCmd As String = "", sysRoot As String = "", sysTemp As String = ""
+            Global.vmsDataViewerPanel.clsScriptSheet.readSystemInfo(m_systemInfoFile, sysCmd, sysRoot, sysTemp)
+            Global.vmsDataViewerPanel.modOthers.pub_run_script(scriptFile, sysCmd, sysRoot, 5000000)
+        End Sub
+
+        ' A sheet read from a file the engine wrote, outside the panel; finish_proc releases it.
+        Public Function makeNewSheet(ByVal sheetPath As String) As ctlVmsDataViewer
+            Dim sheet As New ctlVmsDataViewer
+            sheet.loadObject(True, sheetPath, "", Path.GetFileNameWithoutExtension(sheetPath), m_systemInfoFile, False, Nothing)
+            Return sheet
+        End Function
+
+        Public Sub finish_proc()
+            before_closed_by_parent()
+        End Sub
 #End Region
 
 #Region "selection"
