@@ -407,9 +407,9 @@ Namespace Infragistics.Win.UltraWinGrid
             RaiseEvent CellChange(Me, New CellEventArgs(ActiveCell))
         End Sub
 
-        ' A click or Space on an editable check box: CellChange, then the grid writes the toggled
-        ' value unless the handler wrote the cell itself. (The DataGridView check boxes are
-        ' read-only, so the grid alone toggles them.)
+        ' A click or Space (the DataGridView makes both a content click) on an editable check box:
+        ' CellChange, then the grid writes the toggled value unless the handler wrote the cell
+        ' itself. (The DataGridView check boxes are read-only, so the grid alone toggles them.)
         Private Sub ToggleCheckBox()
             Dim cell As UltraGridCell = ActiveCell
             If cell Is Nothing OrElse Not cell.IsCheckBox OrElse Not cell.Editable Then Return
@@ -421,11 +421,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellContentClick(e)
             If e.RowIndex = CurrentCellAddress.Y AndAlso e.ColumnIndex = CurrentCellAddress.X Then ToggleCheckBox()
-        End Sub
-
-        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-            MyBase.OnKeyDown(e)
-            If e.KeyCode = Keys.Space Then ToggleCheckBox()
         End Sub
 
         Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
