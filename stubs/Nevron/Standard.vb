@@ -39,7 +39,7 @@ Namespace Global.Nevron.Standard
     End Class
 
     Public Class NTextProperties
-        Public Property Font As Font
+        Public Property Font As Font = New Font("Arial", 12) ' the project's SimpleFont default
         Public Property HorzAlign As HorzAlign
         Public Property VertAlign As VertAlign
         Public Property Offset As PointF
