@@ -212,11 +212,10 @@ Namespace Infragistics.Win.UltraWinGrid
         Private Sub Rebuild()
             m_pending = False
             If m_filling OrElse IsDisposed Then Return
-            ' An open editor is left alone; the rows are shown again when it closes.
-            If IsCurrentCellInEditMode Then
-                m_pending = True
-                Return
-            End If
+            ' An open editor is closed (its text written) and opened again with the caret kept.
+            Dim editing As Boolean = IsCurrentCellInEditMode
+            Dim caret As Integer = If(TypeOf EditingControl Is TextBox, DirectCast(EditingControl, TextBox).SelectionStart, -1)
+            If editing AndAlso Not EndEdit() Then Return
             EnsureBound()
             Dim bands As BandsCollection = m_layout.BandList
             Dim keepRow As UltraGridRow = ActiveRow
@@ -249,6 +248,8 @@ Namespace Infragistics.Win.UltraWinGrid
                 AddRows(New RowsCollection(Me, bands(0), Nothing), 0)
                 If keepRow IsNot Nothing AndAlso m_shownAt.ContainsKey(keepRow) AndAlso keepColumn < ColumnCount AndAlso Columns(keepColumn).Visible Then
                     CurrentCell = MyBase.Rows(m_shownAt(keepRow)).Cells(keepColumn)
+                    If editing AndAlso Not IsCurrentCellInEditMode Then BeginEdit(False)
+                    If caret >= 0 AndAlso TypeOf EditingControl Is TextBox Then DirectCast(EditingControl, TextBox).Select(caret, 0)
                 End If
             Finally
                 m_filling = False
@@ -423,12 +424,20 @@ Namespace Infragistics.Win.UltraWinGrid
             If e.RowIndex = CurrentCellAddress.Y AndAlso e.ColumnIndex = CurrentCellAddress.X Then ToggleCheckBox()
         End Sub
 
+        ' Keys typed into a cell's editor are the grid's KeyDown too; the drop-down's closing is
+        ' AfterCellListCloseUp.
         Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
             MyBase.OnEditingControlShowing(e)
+            RemoveHandler e.Control.KeyDown, AddressOf OnEditorKeyDown
+            AddHandler e.Control.KeyDown, AddressOf OnEditorKeyDown
             Dim combo As ComboBox = TryCast(e.Control, ComboBox)
             If combo Is Nothing Then Return
             RemoveHandler combo.DropDownClosed, AddressOf OnListClosed
             AddHandler combo.DropDownClosed, AddressOf OnListClosed
+        End Sub
+
+        Private Sub OnEditorKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+            OnKeyDown(e)
         End Sub
 
         Private Sub OnListClosed(ByVal sender As Object, ByVal e As EventArgs)
@@ -449,14 +458,6 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim args As New BeforeExitEditModeEventArgs()
             RaiseEvent BeforeExitEditMode(Me, args)
             e.Cancel = args.Cancel
-        End Sub
-
-        Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
-            MyBase.OnCellEndEdit(e)
-            If m_pending Then
-                m_pending = False
-                Changed()
-            End If
         End Sub
 
         Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
