@@ -648,12 +648,10 @@ Namespace Global.Nevron.NChart
     End Enum
 
     Public Enum MeasurementUnits
-        Model
         Pixel
     End Enum
 
     Public Enum ShadowType
-        None
         GaussianBlur
     End Enum
 
@@ -719,7 +717,6 @@ Namespace Global.Nevron.NChart
     End Enum
 
     Public Enum PieLabelMode
-        Center
         LabelsOutsideRound
         ArrowedLabelsOutsideRound
     End Enum
