@@ -1,0 +1,44 @@
+' Stands in for the studio's main program as the sender of window messages to a program whose
+' hidden frmMonitor.txtCtlMsg takes commands (016_VMSDLLServer, 013_Viewer). On Windows the studio
+' sets that TextBox's text by window message; here this program runs the program's own Main in this
+' process with this program's own arguments (so Command() and CmdArgs see them unchanged), and puts
+' each command read from standard input into txtCtlMsg on the form's thread. The program is named
+' by the environment variable SENDER_PROGRAM; commands are blocks of lines parted by a blank line,
+' each block's lines joined with LF, the form processMsg reads; a block "#click NAME" presses the
+' form's button NAME instead.
+Module Sender
+    <STAThread()>
+    Sub Main(ByVal args() As String)
+        Dim entry As Reflection.MethodInfo = Reflection.Assembly.LoadFrom(Environment.GetEnvironmentVariable("SENDER_PROGRAM")).EntryPoint
+        Dim commands() As String = Console.In.ReadToEnd().Replace(vbCrLf, vbLf).Split(New String() {vbLf & vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        Dim feeder As New Threading.Thread(Sub() Send(commands))
+        feeder.IsBackground = True
+        feeder.Start()
+        If entry.GetParameters().Length = 0 Then
+            entry.Invoke(Nothing, Nothing)
+        Else
+            entry.Invoke(Nothing, New Object() {args})
+        End If
+    End Sub
+
+    ' Waits for the form that holds txtCtlMsg to be shown modally (the program is then set up and
+    ' has written its answer files), then sets its text once a command, as the message would.
+    Private Sub Send(ByVal commands() As String)
+        Dim form As Form = Nothing
+        Do While form Is Nothing
+            Threading.Thread.Sleep(100)
+            form = Application.OpenForms.Cast(Of Form)().ToArray().FirstOrDefault(Function(f) f.Modal AndAlso f.Controls.Find("txtCtlMsg", True).Length > 0)
+        Loop
+        For Each cmd As String In commands.Select(Function(c) c.Trim(ChrW(10)))
+            Console.WriteLine("sent: " & cmd.Replace(vbLf, "|"))
+            ' "#click NAME" presses the form's button NAME, as the user would.
+            Dim target As Control = form.Controls.Find(If(cmd.StartsWith("#click "), cmd.Substring(7), "txtCtlMsg"), True)(0)
+            Try
+                form.Invoke(Sub() If cmd.StartsWith("#click ") Then target.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {EventArgs.Empty}) Else target.Text = cmd)
+            Catch ex As Exception
+                ' The program's own error while taking the command; the next command still goes.
+                Console.WriteLine("error: " & ex.GetBaseException().Message)
+            End Try
+        Next
+    End Sub
+End Module
