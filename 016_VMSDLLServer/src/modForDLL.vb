@@ -16,31 +16,31 @@ Module modForDLL
     Private loadedDll As New Dictionary(Of String, System.Reflection.Assembly)
 
     Public Sub msgboxShow(ByVal msg As String)
-        MsgBox(msg, MsgBoxStyle.Exclamation, "VMSDLLServer")
+        MsgBox(msg)
     End Sub
 
     ' SendMessage: lines 2 on are the text for hwnd. SendMessageDirected: line 2 is the window to
     ' send to, lines 3 on its text. vmsDynLoadDll: line 2 is the DLL to load; its name goes to hwnd.
-    ' Each ends at frmMonitor.sendMessageToClient, whose return value is given back.
-    Public Function callVCPP(ByVal hwnd As Integer, ByVal args() As String) As Integer
+    ' Each ends at frmMonitor.sendMessageToClient.
+    Public Sub callVCPP(ByVal hwnd As Integer, ByVal args() As String)
         Select Case args(0)
             Case "SendMessage"
-                callVCPP = monitor.sendMessageToClient(hwnd, Join(args.Skip(1).ToArray(), vbLf))
+                monitor.sendMessageToClient(hwnd, Join(args.Skip(1).ToArray(), vbLf))
             Case "SendMessageDirected"
-                callVCPP = monitor.sendMessageToClient(CInt(args(1)), Join(args.Skip(2).ToArray(), vbLf))
+                monitor.sendMessageToClient(CInt(args(1)), Join(args.Skip(2).ToArray(), vbLf))
             Case "vmsDynLoadDll"
                 loadedDll(args(1)) = System.Reflection.Assembly.LoadFrom(args(1))
-                callVCPP = monitor.sendMessageToClient(hwnd, loadedDll(args(1)).FullName)
+                monitor.sendMessageToClient(hwnd, loadedDll(args(1)).FullName)
         End Select
-    End Function
+    End Sub
 
     ' CallProc: line 2 is a DLL loaded by vmsDynLoadDll, line 3 a procedure in it (Namespace.Type.Method),
     ' lines 4 on its arguments; what the procedure returns goes to hwnd as text.
-    Public Function callVCPPDs(ByVal hwnd As Integer, ByVal args() As String) As Integer
+    Public Sub callVCPPDs(ByVal hwnd As Integer, ByVal args() As String)
         Dim p As Integer = InStrRev(args(2), ".")
         Dim procType As Type = loadedDll(args(1)).GetType(Left(args(2), p - 1), True)
         Dim result As Object = CompilerServices.NewLateBinding.LateGet(Nothing, procType, Mid(args(2), p + 1), args.Skip(3).ToArray(), Nothing, Nothing, Nothing)
-        callVCPPDs = monitor.sendMessageToClient(hwnd, CStr(result))
-    End Function
+        monitor.sendMessageToClient(hwnd, CStr(result))
+    End Sub
 
 End Module

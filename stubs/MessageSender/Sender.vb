@@ -31,10 +31,15 @@ Module Sender
         Loop
         For Each cmd As String In commands.Select(Function(c) c.Trim(ChrW(10)))
             Console.WriteLine("sent: " & cmd.Replace(vbLf, "|"))
-            ' "#click NAME" presses the form's button NAME, as the user would.
-            Dim target As Control = form.Controls.Find(If(cmd.StartsWith("#click "), cmd.Substring(7), "txtCtlMsg"), True)(0)
+            Dim click As Boolean = cmd.StartsWith("#click ")
+            Dim target As Control = form.Controls.Find(If(click, cmd.Substring(7), "txtCtlMsg"), True)(0)
             Try
-                form.Invoke(Sub() If cmd.StartsWith("#click ") Then target.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {EventArgs.Empty}) Else target.Text = cmd)
+                If click Then
+                    ' The control's own OnClick, as a user's click (PerformClick skips a form shown hidden).
+                    form.Invoke(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {EventArgs.Empty}))
+                Else
+                    form.Invoke(Sub() target.Text = cmd)
+                End If
             Catch ex As Exception
                 ' The program's own error while taking the command; the next command still goes.
                 Console.WriteLine("error: " & ex.GetBaseException().Message)
