@@ -7,13 +7,13 @@
 ' each block's lines joined with LF, the form processMsg reads; a block "#click NAME" presses the
 ' form's button NAME instead.
 Module Sender
+    Private commands() As String
+
     <STAThread()>
     Sub Main(ByVal args() As String)
         Dim entry As Reflection.MethodInfo = Reflection.Assembly.LoadFrom(Environment.GetEnvironmentVariable("SENDER_PROGRAM")).EntryPoint
-        Dim commands() As String = Console.In.ReadToEnd().Replace(vbCrLf, vbLf).Split(New String() {vbLf & vbLf}, StringSplitOptions.RemoveEmptyEntries)
-        Dim feeder As New Threading.Thread(Sub() Send(commands))
-        feeder.IsBackground = True
-        feeder.Start()
+        commands = Console.In.ReadToEnd().Replace(vbCrLf, vbLf).Split(New String() {vbLf & vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        AddHandler Application.Idle, AddressOf FormIdle
         If entry.GetParameters().Length = 0 Then
             entry.Invoke(Nothing, Nothing)
         Else
@@ -21,14 +21,19 @@ Module Sender
         End If
     End Sub
 
-    ' Waits for the form that holds txtCtlMsg to be shown modally (the program is then set up and
-    ' has written its answer files), then sets its text once a command, as the message would.
-    Private Sub Send(ByVal commands() As String)
-        Dim form As Form = Nothing
-        Do While form Is Nothing
-            Threading.Thread.Sleep(100)
-            form = Application.OpenForms.Cast(Of Form)().ToArray().FirstOrDefault(Function(f) f.Modal AndAlso f.Controls.Find("txtCtlMsg", True).Length > 0)
-        Loop
+    ' On the program's UI thread, waiting for messages: once the form that holds txtCtlMsg is shown
+    ' modally (the program is then set up and has written its answer files), the commands start.
+    Private Sub FormIdle(ByVal sender As Object, ByVal e As EventArgs)
+        Dim form As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Controls.Find("txtCtlMsg", True).Length > 0)
+        If form Is Nothing Then Return
+        RemoveHandler Application.Idle, AddressOf FormIdle
+        Dim feeder As New Threading.Thread(Sub() Send(form))
+        feeder.IsBackground = True
+        feeder.Start()
+    End Sub
+
+    ' Sets txtCtlMsg's text once a command, on the form's thread, as the message would.
+    Private Sub Send(ByVal form As Form)
         For Each cmd As String In commands.Select(Function(c) c.Trim(ChrW(10)))
             Console.WriteLine("sent: " & cmd.Replace(vbLf, "|"))
             Dim click As Boolean = cmd.StartsWith("#click ")
