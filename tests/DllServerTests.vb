@@ -6,6 +6,7 @@ Imports Xunit
 ' stand-in's process, each command set into txtCtlMsg. Mono's method trace shows each relay's window
 ' handle and text at frmMonitor.sendMessageToClient, where it meets SendMessageA (a no-op on Mono).
 Public Class DllServerTests
+    Implements IDisposable
     Private ReadOnly dir As String = AppDomain.CurrentDomain.BaseDirectory
     Private ReadOnly server As String = Path.Combine(dir, "VMSDLLServer.exe")
     Private ReadOnly info As String = Path.Combine(Path.GetTempPath(), "dllserver" & Guid.NewGuid().ToString("N") & ".inf")
@@ -14,6 +15,12 @@ Public Class DllServerTests
 
     Public Sub New()
         File.WriteAllText(info, "c" & vbCrLf & "t" & vbCrLf & "r" & vbCrLf & "i" & vbCrLf & "1" & vbCrLf)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As String In Directory.GetFiles(Path.GetTempPath(), Path.GetFileName(info) & "*")
+            File.Delete(f)
+        Next
     End Sub
 
     Private Function Start(ByVal commands As String, ByVal traced As String) As Process
