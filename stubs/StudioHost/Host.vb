@@ -4,7 +4,7 @@
 ' make over plain files. A sheet is comma-separated text with a title line (column types 1 string,
 ' 2 integer, 3 real from the values); a list table is a text file of sheet paths, one a line; the
 ' node's ifo file is key<TAB>value lines, vdmNode<key>.result.ifo in the node folder, beside its
-' parents' ones. runScript only shows the script: the studio's script engine is not rebuilt.
+' parents' ones and its outputs vdmNode<key>.<output name>.vdt. runScript only shows the script: the studio's script engine is not rebuilt.
 Imports System.Reflection
 
 Public Class Host
@@ -18,6 +18,7 @@ Public Class Host
     Private ReadOnly m_folder As String, m_key As Short, m_parents As Short(), m_inputs As String()
     Private ReadOnly m_pending As New List(Of String)
     Private m_nTemp As Integer
+    Private m_outputName As String() = {}
     Private m_steps As List(Of String)
     Private m_idle As Integer
 
@@ -124,6 +125,7 @@ Public Class Host
     End Property
 
     Public Sub setIOInfo(nInput As Integer, inputName() As String, inputChangeable As Boolean, nOutput As Integer, outputName() As String, outputChangeable As Boolean, iconImageName As String, helpContext As String)
+        m_outputName = outputName
         Say("host: inputs " & String.Join(",", inputName.Take(nInput)) & "; outputs " & String.Join(",", outputName.Take(nOutput)) & "; icon " & iconImageName & "; help " & helpContext)
     End Sub
 
@@ -146,7 +148,7 @@ Public Class Host
     End Function
 
     Public Function getOutputVdtFile(i As Integer) As String
-        Return Path.Combine(m_folder, "vdmNode" & m_key & ".out" & i & ".vdt")
+        Return Path.Combine(m_folder, "vdmNode" & m_key & "." & m_outputName(i) & ".vdt")
     End Function
 
     ''' <summary>A new empty file, as a temporary file name is handed out.</summary>
