@@ -147,6 +147,7 @@ Public Class frmMain
             m_vmsObj.printMsgToVMS(m_vmsObj.myCaptionName & ": 実行に失敗しました")
         Else
             m_vmsObj.printMsgToVMS(m_vmsObj.myCaptionName & ": OK")
+            run = True
         End If
     End Function
 
