@@ -280,6 +280,11 @@ Public Module Program
             i += 1
         End While
         Dim host As New Host(args(1), key, parents, inputs.ToArray)
-        Return If(host.Drive(args(0), action, steps), 0, 1)
+        Try
+            Return If(host.Drive(args(0), action, steps), 0, 1)
+        Catch ex As Exception
+            Console.WriteLine("host: the node failed: " & ex.Message)
+            Return 1
+        End Try
     End Function
 End Module
