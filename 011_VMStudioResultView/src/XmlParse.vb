@@ -5,15 +5,17 @@ Imports System.Xml
 ''' <summary>
 ''' Turns ChartViewer's settings XML into INI text and back. Each leaf element is one line
 ''' "path=value"; the path joins the element names from the root with ".". The root carries the
-''' viewer index, Chart(0); an element whose siblings all share its name carries its position,
-''' Block(1); an attribute is ".@name"; a keyed item of a property bag is "Properties(Key)=value".
-''' Comments, headers and lines of other viewers are passed over when reading.
-''' TrimIniString cuts one block or layer out of such text with its indices left empty, Block(),
-''' and SupplementIniString fills them in again.
+''' viewer index, Chart(0); an element with same-named siblings carries its place among them,
+''' Block(1), and one without stands for (0); an attribute is ".@name"; a keyed item of a property
+''' bag is "Properties(Key)=value". Comments, headers and lines of other viewers are passed over
+''' when reading. TrimIniString cuts one block or layer out of such text with its indices left
+''' empty, Block(), and SupplementIniString fills them in again.
 ''' </summary>
 Public Class XmlParse
 
     Private Const XsiNs As String = "http://www.w3.org/2001/XMLSchema-instance"
+    Private Const BlockSegment As String = "\.Block(?:\((\d+)\))?(?=\.|$)"
+    Private Const LayerSegment As String = "\.Layer(?:\((\d+)\))?(?=\.|$)"
     Private Shared ReadOnly LineRegex As New Regex("^(\w+)\((\d*)\)((?:\.[^=]+)?)=(.*)$")
 
     Public Function ConvertXmlToIni(ByVal xml As String, ByVal viewerIndex As Integer) As String
@@ -37,15 +39,15 @@ Public Class XmlParse
             Return
         End If
 
-        Dim isList As Boolean = children.All(Function(c) c.Name = children(0).Name)
-        For i As Integer = 0 To children.Count - 1
-            Dim child As XmlElement = children(i)
-            If isList And child.HasAttribute("Key") Then
+        For Each child As XmlElement In children
+            Dim name As String = child.Name
+            Dim same As List(Of XmlElement) = children.FindAll(Function(c) c.Name = name)
+            If child.HasAttribute("Key") Then
                 sb.Append(path & "(" & child.GetAttribute("Key") & ")=" & child.InnerText & vbCrLf)
-            ElseIf isList Then
-                WriteElement(child, path & "." & child.Name & "(" & i & ")", sb)
+            ElseIf same.Count > 1 Then
+                WriteElement(child, path & "." & name & "(" & same.IndexOf(child) & ")", sb)
             Else
-                WriteElement(child, path & "." & child.Name, sb)
+                WriteElement(child, path & "." & name, sb)
             End If
         Next
     End Sub
@@ -80,11 +82,10 @@ Public Class XmlParse
                 End If
 
                 Dim sm As Match = Regex.Match(seg, "^([^(]+)(?:\((.*)\))?$")
-                path &= "." & seg
+                Dim name As String = sm.Groups(1).Value
                 If sm.Groups(2).Success And Not IsNumeric(sm.Groups(2).Value) Then
                     ' Properties(Key)=value: one keyed item of the bag.
-                    path = path.Substring(0, path.Length - seg.Length) & sm.Groups(1).Value
-                    node = GetChild(doc, nodes, node, path, sm.Groups(1).Value)
+                    node = GetChild(doc, nodes, node, path & "." & name & "(0)", name)
                     Dim item As XmlElement = doc.CreateElement("Property")
                     item.SetAttribute("Key", sm.Groups(2).Value)
                     item.InnerText = value
@@ -92,7 +93,8 @@ Public Class XmlParse
                     isLeaf = False
                     Exit For
                 End If
-                node = GetChild(doc, nodes, node, path, sm.Groups(1).Value)
+                path &= "." & name & "(" & If(sm.Groups(2).Value = "", "0", sm.Groups(2).Value) & ")"
+                node = GetChild(doc, nodes, node, path, name)
             Next
 
             If isLeaf And Not node.HasChildNodes Then node.InnerText = value
@@ -123,16 +125,16 @@ Public Class XmlParse
 
             Dim path As String = m.Groups(3).Value
             If 0 <= blockIndex Then
-                Dim bm As Match = Regex.Match(path, "\.Block\((\d+)\)")
-                If Not bm.Success OrElse CInt(bm.Groups(1).Value) <> blockIndex Then Continue For
-                Dim lm As Match = Regex.Match(path, "\.Layer\((\d+)\)")
+                Dim bm As Match = Regex.Match(path, BlockSegment)
+                If Not bm.Success OrElse Val(bm.Groups(1).Value) <> blockIndex Then Continue For
+                Dim lm As Match = Regex.Match(path, LayerSegment)
                 If lm.Success Then
-                    If 0 <= layerIndex And CInt(lm.Groups(1).Value) <> layerIndex Then Continue For
+                    If 0 <= layerIndex And Val(lm.Groups(1).Value) <> layerIndex Then Continue For
                 ElseIf layerOnly Then
                     Continue For
                 End If
-                path = Regex.Replace(path, "\.Block\(\d+\)", ".Block()", RegexOptions.None)
-                If 0 <= layerIndex Then path = Regex.Replace(path, "\.Layer\(\d+\)", ".Layer()")
+                path = Regex.Replace(path, BlockSegment, ".Block()")
+                If 0 <= layerIndex Then path = Regex.Replace(path, LayerSegment, ".Layer()")
             End If
             sb.Append(m.Groups(1).Value & "()" & path & "=" & m.Groups(4).Value & vbCrLf)
         Next
