@@ -43,11 +43,18 @@ Public Class ResultFormTests
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                Dim f As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = formType)
-                               If f IsNot Nothing Then t.Stop() : onOpen(f)
+                               If f Is Nothing Then Return
+                               t.Stop()
+                               onOpen(f)
+                               If f.DialogResult = DialogResult.None Then f.Close() ' a failed check must not hang the run
                            End Sub
         t.Start()
         modal()
         t.Stop()
+    End Sub
+
+    Private Shared Sub Click(ByVal f As Form, ByVal button As String)
+        CType(f.Controls.Find(button, True)(0), Button).PerformClick()
     End Sub
 
     Private Shared Sub ChartMenu(ByVal cvc As ChartsViewerControl, ByVal chart As ChartViewer, ByVal text As String)
@@ -109,9 +116,12 @@ Public Class ResultFormTests
     Public Sub ResultViewerNewChartFromSheetMenu()
         Dim f As frmResultForm = Open("")
         Dim v As ResultViewer = f.GetResultViewer()
-        WhileModal("ChartBaseSettingDialog", Sub(d) d.Controls.Find("Exec_Button", True)(0).GetType().GetMethod("PerformClick").Invoke(d.Controls.Find("Exec_Button", True)(0), Nothing),
-                   Sub() v.added_menu_click(New MenuItem("新規チャート作成"), v.GetPanel().search_by_name("d1")))
-        Assert.Equal(1, v.GetChartSet().GetChartList().Count)
+        WhileModal("ChartBaseSettingDialog", Sub(d)
+                                                 CType(d.Controls.Find("ColSelectGrid", True)(0), Infragistics.Win.UltraWinGrid.UltraGrid).Rows(1).Cells("選択列").Value = "y"
+                                                 Click(d, "Exec_Button")
+                                             End Sub, Sub() v.added_menu_click(New MenuItem("新規チャート作成"), v.GetPanel().search_by_name("d1")))
+        Dim c As ChartViewer = v.GetChartSet().GetChartList().Cast(Of ChartViewer)().Single()
+        Assert.Equal("y", c.Blocks(0).Layers(0).PropertyBag.Hash("YCol"))
         f.Close()
     End Sub
 
@@ -146,7 +156,7 @@ Public Class ResultFormTests
         Assert.Same(f, c(1).FindForm())
         WhileModal("DevNumChangeDialog", Sub(d)
                                              CType(d, Object).devNum = 3
-                                             d.Controls.Find("Exec_Button", True)(0).GetType().GetMethod("PerformClick").Invoke(d.Controls.Find("Exec_Button", True)(0), Nothing)
+                                             Click(d, "Exec_Button")
                                          End Sub, Sub() ChartMenu(cvc, c(1), "分割数の変更"))
         Assert.Equal(3, cvc.DevNum)
         Assert.Single(cvc.Controls.OfType(Of ChartStepControl)())
