@@ -209,18 +209,22 @@ Public Class ChartsViewerControl
     Public Function LoadResult(ByVal path As String) As Boolean
         If Not System.IO.File.Exists(path) Then Return False
         Dim settings As New SortedList
+        Dim names As New Hashtable
         For Each line As String In System.IO.File.ReadAllLines(path, System.Text.Encoding.GetEncoding("shift-jis"))
             Dim kv() As String = Split(line, "=", 2)
             If kv.Length = 2 AndAlso kv(0).StartsWith("DataSheet") AndAlso IsNumeric(kv(0).Substring(9)) Then
                 Dim s As New ChartInitSetting
                 s.dataSheetName = kv(1)
                 settings(CInt(kv(0).Substring(9))) = s
+            ElseIf kv.Length = 2 AndAlso kv(0).StartsWith("ChartName") Then
+                names(kv(0).Substring(9)) = kv(1)
             End If
         Next
         For Each idx As Integer In settings.Keys
             Dim s As ChartInitSetting = settings(idx)
             Dim chart As ChartViewer = CreateNewChart(m_dvp.search_by_name(s.dataSheetName), False, Nothing)
             chart.Read(path, True, idx)
+            chart.Name = names(idx.ToString())
             AddChart(chart, True)
         Next
         Return settings.Count > 0
