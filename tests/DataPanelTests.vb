@@ -67,7 +67,7 @@ Public Class DataPanelTests
     End Function
 
     Private Function openDialog(ByVal sheetName As String, ByVal tab As Integer) As frm操作指定
-        panel.launchDataHandling(sheetName, -1, -1)
+        clickMenu(panel.search_by_name(sheetName), "データハンドリング")
         Dim form As frm操作指定 = panel.myOperationForm
         member(form, "UltraTabControl1").Tabs(tab).Selected = True
         Return form

@@ -32,6 +32,8 @@ Namespace Global.vmstudioDataViewer
         Private m_types() As Type = New Type() {}
         Private m_cols() As Array = New Array() {}
         Private m_nRow As Integer = 0
+        Private m_selected() As Boolean = New Boolean() {}
+        Private m_showingSelection As Boolean = False
         Private m_showFrontScrn As Boolean = False
         Private m_fontName As String = ""
         Private m_fontSize As String = ""
@@ -158,6 +160,7 @@ Namespace Global.vmstudioDataViewer
         End Function
 
         Private Sub fillGrid()
+            ReDim m_selected(m_nRow - 1)
             Dim table As New DataTable(m_sheetName)
             For c As Integer = 0 To m_titles.Length - 1
                 table.Columns.Add(New DataColumn("c" & c, m_types(c)) With {.Caption = m_titles(c)})
@@ -179,6 +182,11 @@ Namespace Global.vmstudioDataViewer
                 grid.Columns(c).HeaderText = m_titles(c)
                 grid.Columns(c).SortMode = DataGridViewColumnSortMode.NotSortable
             Next
+            m_showingSelection = True
+            For i As Integer = 0 To Math.Min(grid.Rows.Count, m_nRow) - 1
+                grid.Rows(i).Selected = m_selected(i)
+            Next
+            m_showingSelection = False
         End Sub
 #End Region
 
@@ -306,22 +314,32 @@ Namespace Global.vmstudioDataViewer
 #End Region
 
 #Region "selection"
+        ' The selection is kept per sheet row and shown on the grid rows once they exist.
         Public Property Selected(ByVal i As Integer) As Boolean
             Get
-                Return grid.Rows(i).Selected
+                Return m_selected(i)
             End Get
             Set(ByVal value As Boolean)
-                grid.Rows(i).Selected = value
+                m_selected(i) = value
+                If i < grid.Rows.Count Then grid.Rows(i).Selected = value
             End Set
         End Property
 
         Public Sub SetNoActiveRow()
+            Array.Clear(m_selected, 0, m_selected.Length)
             grid.ClearSelection()
         End Sub
 
         Public Sub SelectByArray(ByVal rows() As Integer, ByVal doSelect As Boolean)
             For Each i As Integer In rows
-                grid.Rows(i).Selected = doSelect
+                Selected(i) = doSelect
+            Next
+        End Sub
+
+        Private Sub grid_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles grid.SelectionChanged
+            If m_showingSelection Or grid.Rows.Count <> m_nRow Then Exit Sub
+            For i As Integer = 0 To m_nRow - 1
+                m_selected(i) = grid.Rows(i).Selected
             Next
         End Sub
 #End Region
