@@ -1,3 +1,4 @@
+' Stand-in for the studio's script engine vmsScript.exe (started by 015's data handling); see below.
 Option Strict Off
 Option Explicit On
 
