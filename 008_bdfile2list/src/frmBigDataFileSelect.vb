@@ -199,7 +199,7 @@ Public Class frmBigDataFileSelect
         Dim retNode As TreeNode = Nothing
         Dim cNum As Integer
         Try
-            sFile = Dir(folderPath & "\*.vdt")
+            sFile = Dir(IO.Path.Combine(folderPath, "*.vdt"))
             If sFile = "" Then
                 Exit Function
             End If
@@ -319,7 +319,7 @@ Public Class frmBigDataFileSelect
                 For Each cNode2 In cNode.Nodes
                     If cNode2.Checked Then
                         ReDim Preserve m_vdtFiles(j)
-                        m_vdtFiles(j) = cNode2.FullPath
+                        m_vdtFiles(j) = IO.Path.Combine(cNode.Text, cNode2.Text)
                         j = j + 1
                     End If
                 Next

@@ -407,7 +407,7 @@ Public Class frmOpenFileAndFolderDialog
         For selectedItemIndex = 0 To selectedItemCount - 1
             ' Paths are built from m_currentNode, which is the folder currently listed, not the
             ' tree selection.
-            fileNames(selectedItemIndex) = m_currentNode.Tag.fullname & "\" & ListView1.SelectedItems.Item(selectedItemIndex).Text
+            fileNames(selectedItemIndex) = IO.Path.Combine(m_currentNode.Tag.fullname, ListView1.SelectedItems.Item(selectedItemIndex).Text)
         Next
 
         '＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝
@@ -491,7 +491,7 @@ Public Class frmOpenFileAndFolderDialog
             If selectedItemCollection.Count = 1 Then
                 Dim selectedItem As String = selectedItemCollection(0).Text
                 ' Files fall through here. Only a folder under the listed folder is opened.
-                If IO.Directory.Exists(m_exploreCurrentNode.Tag.fullname & "\" & selectedItem) = False Then
+                If IO.Directory.Exists(IO.Path.Combine(m_exploreCurrentNode.Tag.fullname, selectedItem)) = False Then
                     Exit Sub
                 End If
                 'ノードを取得する
@@ -580,7 +580,7 @@ Public Class frmOpenFileAndFolderDialog
         Dim selectedItem As String = ListView1.SelectedItems(0).Text
 
         'ただのファイルだったら何もしない
-        If IO.Directory.Exists(m_exploreCurrentNode.Tag.fullname & "\" & selectedItem) = False Then
+        If IO.Directory.Exists(IO.Path.Combine(m_exploreCurrentNode.Tag.fullname, selectedItem)) = False Then
             Exit Sub
         End If
 
