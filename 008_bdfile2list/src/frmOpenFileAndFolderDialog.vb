@@ -353,7 +353,8 @@ Public Class frmOpenFileAndFolderDialog
         Dim pathLayers() As String
         ' "C:/Users/x\" becomes "C:\Users\x", which splits into {"C:", "Users", "x"}. Forward
         ' slashes and a trailing backslash are accepted.
-        pathLayers = Split(Replace(path, "/", "\").Trim("\"c), "\")
+        pathLayers = Split(Replace(path, "/", "\").TrimEnd("\"c), "\")
+        If pathLayers(0) = "" Then pathLayers(0) = "/" 'Unix: the root "/" is the drive node
 
         '比較対象
         Dim compareWith As TreeNodeCollection = TreeView1.Nodes
@@ -648,7 +649,8 @@ Public Class frmOpenFileAndFolderDialog
 
         ' Splits on "\" only and looks up each segment by key, expanding down to the last folder
         ' in the history.
-        pathLayers = Split(ComboBoxShowFolder.Text, "\")
+        pathLayers = Split(Replace(ComboBoxShowFolder.Text, "/", "\"), "\")
+        If pathLayers(0) = "" Then pathLayers(0) = "/" 'Unix: the root "/" is the drive node
 
         'それぞれのフォルダを展開
         For Each pLayer In pathLayers
