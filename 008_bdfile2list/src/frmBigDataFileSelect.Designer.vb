@@ -78,7 +78,6 @@ Partial Class frmBigDataFileSelect
         Me.TreeView1.Name = "TreeView1"
         Me.TreeView1.SelectedImageIndex = 0
         Me.TreeView1.Size = New System.Drawing.Size(336, 307)
-        Me.TreeView1.StateImageList = Me.ImageList2
         Me.TreeView1.TabIndex = 4
         '
         'ImageList1

@@ -413,9 +413,9 @@ Public Class frmOpenFileAndFolderDialog
 
         '＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝
         m_OK = True
-        ' Hiding ends ShowDialog, so showOFFD returns m_OK. The form is not disposed and can be
-        ' reused.
-        Me.Hide()
+        ' Closing ends ShowDialog, so showOFFD returns m_OK. A modal form is not disposed and can be
+        ' reused. (Ended by Hide, Mono leaves the calling form disabled.)
+        Me.Close()
 
     End Sub
 
@@ -430,7 +430,7 @@ Public Class frmOpenFileAndFolderDialog
         ReDim fileNames(0)
 
         m_OK = False
-        Me.Hide()
+        Me.Close()
 
     End Sub
 

@@ -94,7 +94,7 @@ Public Class Host
             GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(CInt(rc(1)), CInt(rc(0)))})
         ElseIf TypeOf c Is CheckBox Then
             DirectCast(c, CheckBox).Checked = Not DirectCast(c, CheckBox).Checked
-        ElseIf TypeOf c Is ComboBox Then
+        ElseIf TypeOf c Is ComboBox AndAlso IsNumeric(parts(1)) Then
             DirectCast(c, ComboBox).SelectedIndex = CInt(parts(1))
         ElseIf TypeOf c Is NumericUpDown Then
             DirectCast(c, NumericUpDown).Value = CDec(parts(1))
