@@ -84,7 +84,8 @@ Public Class Host
     End Sub
 
     ''' <summary>"Name" clicks a button or toggles a check box, "Name=v" sets a combo box's index or
-    ''' a control's value or text, "Name:r,c" clicks cell (r, c) of a grid.</summary>
+    ''' a control's value or text or toggles item v of a checked list, "Name:r,c" clicks cell (r, c) of a
+    ''' grid, "Name:i,Key" selects top node i of a tree and presses Key.</summary>
     Private Shared Sub Press(form As Form, stepText As String)
         Dim parts = stepText.Split({"="c, ":"c}, 2)
         Dim c As Control = form.Controls.Find(parts(0), True).FirstOrDefault
@@ -92,6 +93,13 @@ Public Class Host
             Dim g = DirectCast(c, DataGridView), rc = parts(1).Split(","c)
             g.CurrentCell = g.Rows(CInt(rc(0))).Cells(CInt(rc(1)))
             GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(CInt(rc(1)), CInt(rc(0)))})
+        ElseIf TypeOf c Is TreeView Then
+            Dim t = DirectCast(c, TreeView), nk = parts(1).Split(","c)
+            t.SelectedNode = t.Nodes(CInt(nk(0)))
+            GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(t, {New KeyEventArgs(CType([Enum].Parse(GetType(Keys), nk(1)), Keys))})
+        ElseIf TypeOf c Is CheckedListBox Then
+            Dim l = DirectCast(c, CheckedListBox), i = CInt(parts(1))
+            l.SetItemChecked(i, Not l.GetItemChecked(i))
         ElseIf TypeOf c Is CheckBox Then
             DirectCast(c, CheckBox).Checked = Not DirectCast(c, CheckBox).Checked
         ElseIf TypeOf c Is ComboBox AndAlso IsNumeric(parts(1)) Then
