@@ -1,10 +1,15 @@
+Imports System.Reflection
 Imports Xunit
 Imports VMStudio.ResultView
 
+' 011 chart library: each job through its own code on a comma-separated sheet read with DataSheet.
 Public Class ChartLibTests
 
+    Private Shared ReadOnly Dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "chartlib")
+
     Private Shared Function Sheet() As DataSheet
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "chartlib_sheet.csv")
+        IO.Directory.CreateDirectory(Dir)
+        Dim path As String = IO.Path.Combine(Dir, "sheet.csv")
         IO.File.WriteAllLines(path, New String() {
             "name,x,y,z,v,w,u",
             "a,1,2,3,4,5,1",
@@ -17,13 +22,6 @@ Public Class ChartLibTests
         Return ds
     End Function
 
-    Private Shared Function Viewer(ByVal ds As DataSheet) As ChartViewer
-        Dim v As New ChartViewer
-        v.Size = New Size(400, 300)
-        v.DataSheet = ds
-        Return v
-    End Function
-
     Private Shared Function Setting(ByVal ct As BaseSetting.BaseChartType, ByVal x As String, ByVal y As String, Optional ByVal z As String = "", Optional ByVal v As String = "", Optional ByVal w As String = "", Optional ByVal u As String = "") As BaseSetting
         Dim bs As New BaseSetting
         bs.ChartType = ct
@@ -31,6 +29,40 @@ Public Class ChartLibTests
         bs.vColNameStr = v : bs.wColNameStr = w : bs.uColNameStr = u
         Return bs
     End Function
+
+    Private Shared Function Viewer(ByVal bs As BaseSetting) As ChartViewer
+        Dim v As New ChartViewer
+        v.Size = New Size(400, 300)
+        v.DataSheet = Sheet()
+        If bs IsNot Nothing Then v.CreateLayerByBaseSetting(bs)
+        v.RedrawImmediate()
+        Return v
+    End Function
+
+    ' A Friend member (designer controls, private helpers) of the project's classes.
+    Private Shared Function Member(ByVal obj As Object, ByVal name As String, ParamArray ByVal args() As Object) As Object
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim p As PropertyInfo = obj.GetType.GetProperty(name, flags)
+        If p IsNot Nothing Then Return p.GetValue(obj, Nothing)
+        Dim fi As FieldInfo = obj.GetType.GetField(name, flags)
+        If fi IsNot Nothing Then Return fi.GetValue(obj)
+        Return obj.GetType.GetMethod(name, flags).Invoke(obj, args)
+    End Function
+
+    ' Answers the next modal form of type T as its user would, from inside its message loop.
+    Private Shared Sub Answer(Of T As Form)(ByVal act As Action(Of T))
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If TypeOf f Is T AndAlso f.Visible Then
+                                           timer.Dispose()
+                                           act(DirectCast(f, T))
+                                           Return
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+    End Sub
 
     <Fact>
     Public Sub EachChartTypeDraws()
@@ -50,13 +82,252 @@ Public Class ChartLibTests
             New Object() {BaseSetting.BaseChartType.Radar, "y,z", "name", "", "", "", "", ChartType.Radar},
             New Object() {BaseSetting.BaseChartType.Surface, "x", "y", "z", "", "", "", ChartType.Surface}}
         For Each c In cases
-            Dim v = Viewer(Sheet())
-            v.CreateLayerByBaseSetting(Setting(c(0), c(1), c(2), c(3), c(4), c(5), c(6)))
-            v.RedrawImmediate()
+            Dim v = Viewer(Setting(c(0), c(1), c(2), c(3), c(4), c(5), c(6)))
             Dim layer As ChartLayer = v.Blocks(0).Layers(0)
             Assert.Equal(CType(c(7), ChartType), layer.ChartType)
             Assert.True(v.PrimitiveChartControl.Charts(0).Series.Count > 0, c(0).ToString)
             v.Dispose()
         Next
+    End Sub
+
+    <Fact>
+    Public Sub SettingsSaveAndReadAsXmlAndIni()
+        Dim v = Viewer(Setting(BaseSetting.BaseChartType.Bar, "name", "y,z"))
+        Dim xml As String = IO.Path.Combine(Dir, "chart.xml")
+        Dim ini As String = IO.Path.Combine(Dir, "chart.ini")
+        v.Save(xml)
+        v.Save(ini, True)
+        Assert.Contains("Chart(0).Blocks.Block.Layers.Layer(1).Properties(YCol)=z", IO.File.ReadAllText(ini))
+
+        For Each iniStyle In New Boolean() {False, True}
+            Dim r = Viewer(Nothing)
+            r.Read(If(iniStyle, ini, xml), iniStyle)
+            Assert.True(r.IsLoadedChart)
+            Assert.Equal(2, r.Blocks(0).Layers.Count)
+            Assert.Equal(ChartType.Bar, r.Blocks(0).Layers(1).ChartType)
+            Assert.Equal("z", r.Blocks(0).Layers(1).YCol)
+        Next
+
+        ' A pie section cut from another chart's settings is plotted into a block of its own.
+        Dim pie = Viewer(Setting(BaseSetting.BaseChartType.Pie, "name", "y"))
+        pie.Save(ini, True)
+        Dim section As String = New XmlParse().TrimIniString(IO.File.ReadAllText(ini), 0, 0, False)
+        Assert.True(v.PlotByString(section))
+        Assert.Equal(2, v.Blocks.Count)
+        Assert.Equal(ChartType.Pie, v.Blocks(1).Layers(0).ChartType)
+    End Sub
+
+    <Fact>
+    Public Sub XmlParseConvertsBothWaysAndCutsSections()
+        Dim x As New XmlParse
+        Dim xml As String = "<Chart><Blocks><Block><Axes><Axis ID=""PrimaryX""><Title>t</Title></Axis></Axes><Layers>" &
+            "<Layer><Properties><Property Key=""ChartType"" Type=""ChartType"">Pie</Property></Properties></Layer>" &
+            "<Layer><Properties><Property Key=""YCol"" Type=""String"">y</Property></Properties></Layer></Layers></Block></Blocks></Chart>"
+        Dim ini As String = x.ConvertXmlToIni(xml, 2)
+        Assert.Equal("Chart(2).Blocks.Block.Axes.Axis.@ID=PrimaryX" & vbCrLf &
+                     "Chart(2).Blocks.Block.Axes.Axis.Title=t" & vbCrLf &
+                     "Chart(2).Blocks.Block.Layers.Layer(0).Properties(ChartType)=Pie" & vbCrLf &
+                     "Chart(2).Blocks.Block.Layers.Layer(1).Properties(YCol)=y" & vbCrLf, ini)
+
+        ' Headers, comments and other viewers' lines are passed over; the keyed items come back.
+        Dim back As String = x.ConvertIniToXml("## header" & vbCrLf & "key=3" & vbCrLf & ini & "Chart(1).Blocks.Block.Axes.Axis.Title=other" & vbCrLf, 2)
+        Assert.Contains("<Axis ID=""PrimaryX""><Title>t</Title></Axis>", back)
+        Assert.Contains("<Property Key=""ChartType"">Pie</Property>", back)
+        Assert.Equal(ini, x.ConvertXmlToIni(back, 2))
+
+        Dim layer1 As String = x.TrimIniString(ini, 0, 1, True)
+        Assert.Equal("Chart().Blocks.Block().Layers.Layer().Properties(YCol)=y" & vbCrLf, layer1)
+        Assert.Contains("Chart().Blocks.Block().Axes.Axis.Title=t", x.TrimIniString(ini, 0, 1, False))
+        Assert.Equal("", x.TrimIniString(ini, 1, 0, False))
+        Assert.Equal("Chart(0).Blocks.Block(1).Layers.Layer(3).Properties(YCol)=y" & vbCrLf, x.SupplementIniString(layer1, 1, 3))
+    End Sub
+
+    <Fact>
+    Public Sub ToolbarSwitchesMouseModesAndRunsCommands()
+        Dim v = Viewer(Setting(BaseSetting.BaseChartType.Bar, "name", "y"))
+        Dim tb As New ChartToolBar
+        v.Toolbar = tb
+        v.Active = True
+        Assert.Equal(ChartMouseMode.CursorMode, v.MouseMode)
+
+        Dim click = Sub(icon As ChartToolBar.CustomIcon)
+                        For Each b As ToolBarButton In tb.Buttons
+                            If b.ImageIndex = icon Then
+                                b.Pushed = True
+                                Member(tb, "OnButtonClick", New ToolBarButtonClickEventArgs(b))
+                            End If
+                        Next
+                    End Sub
+        Dim modes As New Dictionary(Of ChartToolBar.CustomIcon, ChartMouseMode) From {
+            {ChartToolBar.CustomIcon.DataSelect, ChartMouseMode.DataSelect},
+            {ChartToolBar.CustomIcon.MoveView, ChartMouseMode.Offset},
+            {ChartToolBar.CustomIcon.ZoomUp, ChartMouseMode.DataZoom},
+            {ChartToolBar.CustomIcon.ZoomView, ChartMouseMode.Zoom},
+            {ChartToolBar.CustomIcon.RotateView, ChartMouseMode.TrackBall},
+            {ChartToolBar.CustomIcon.NormalCursor, ChartMouseMode.CursorMode}}
+        For Each m In modes
+            click(m.Key)
+            Assert.Equal(m.Value, v.MouseMode)
+        Next
+
+        click(ChartToolBar.CustomIcon.Planar)
+        Dim opened As Boolean = False
+        Answer(Of SaveImageDialog)(Sub(f)
+                                       opened = True
+                                       f.DialogResult = DialogResult.Cancel
+                                   End Sub)
+        click(ChartToolBar.CustomIcon.Save)
+        Assert.True(opened)
+    End Sub
+
+    <Fact>
+    Public Sub SaveAndPrintImage()
+        Dim v = Viewer(Setting(BaseSetting.BaseChartType.Line, "name", "y"))
+        Dim png As String = IO.Path.Combine(Dir, "chart.png")
+        IO.File.Delete(png)
+        Answer(Of SaveImageDialog)(Sub(f)
+                                       f.GetType.GetField("_fileName", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, png)
+                                       DirectCast(Member(f, "ComboFormat"), ComboBox).SelectedItem = "PNG"
+                                       f.DialogResult = DialogResult.OK
+                                   End Sub)
+        v.ShowSaveImageDialog()
+        Using img As New Bitmap(png)
+            Assert.Equal(v.PrimitiveChartControl.Size, img.Size)
+        End Using
+
+        Dim printed As String = Nevron.NChart.NPrintManager.PrintFile
+        IO.File.Delete(printed)
+        Answer(Of PrintImageDialog)(Sub(f) DirectCast(Member(f, "ButtonPrint"), Button).PerformClick())
+        v.ShowPrintImageDialog()
+        Assert.True(IO.File.Exists(printed))
+    End Sub
+
+    <Fact>
+    Public Sub ContextMenuOffersItsActions()
+        Dim v = Viewer(Setting(BaseSetting.BaseChartType.Bar, "name", "y"))
+        Dim texts = Function() v.ViewerMenu.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text).ToList
+        Member(v, "SetViewerMenu")
+        Assert.Equal(New String() {"チャートレイヤーの追加", "クリアしてチャートレイヤーを作成", "共通設定"}, texts())
+
+        v.ActiveObject = v.Blocks(0).Layers(0)
+        Member(v, "SetViewerMenu")
+        Assert.Equal("このチャートレイヤーの再設定", texts()(1))
+        Dim shown As Type = Nothing
+        Answer(Of Parameter)(Sub(f)
+                                 shown = f.GetType
+                                 f.DialogResult = DialogResult.Cancel
+                             End Sub)
+        v.ViewerMenu.MenuItems(0).PerformClick()
+        Assert.Equal(GetType(Parameter), shown)
+
+        Answer(Of OptionDialog)(Sub(f)
+                                    shown = f.GetType
+                                    f.DialogResult = DialogResult.Cancel
+                                End Sub)
+        v.ViewerMenu.MenuItems(v.ViewerMenu.MenuItems.Count - 1).PerformClick()
+        Assert.Equal(GetType(OptionDialog), shown)
+    End Sub
+
+    <Fact>
+    Public Sub ChartBaseSettingDialogBuildsTheLayers()
+        Dim bs As BaseSetting = Setting(BaseSetting.BaseChartType.Bar, "name", "y, z")
+        Dim dlg As New ChartBaseSettingDialog(bs)
+        Dim ds As DataSheet = Sheet()
+        dlg.SetColumns(ds.Titles, Enumerable.Range(0, ds.nCol).Select(Function(i) ds.colType(i)).ToArray)
+        Member(dlg, "GraphTypeCombo").Text = BaseSetting.GetBaseChartTypeStr(BaseSetting.BaseChartType.Line)
+        Answer(Of ChartBaseSettingDialog)(Sub(f) DirectCast(Member(f, "Exec_Button"), Control).GetType.GetMethod("PerformClick").Invoke(Member(f, "Exec_Button"), Nothing))
+        Assert.Equal(DialogResult.OK, dlg.ShowDialog())
+        Assert.Equal(BaseSetting.BaseChartType.Line, bs.ChartType)
+        Assert.Equal(2, bs.layeres.Length)
+        Assert.Equal("z", bs.layeres(1).propList(LayerSettingBase.Key_YCol))
+    End Sub
+
+    <Fact>
+    Public Sub OptionDialogWritesLegendAndTitle()
+        Dim v = Viewer(Setting(BaseSetting.BaseChartType.Bar, "name", "y"))
+        Answer(Of OptionDialog)(Sub(f)
+                                    DirectCast(Member(f, "CheckLegendVisible"), CheckBox).Checked = False
+                                    DirectCast(Member(f, "TextLegendTitle"), TextBox).Text = "凡例タイトル"
+                                    DirectCast(Member(f, "TextTitleString"), TextBox).Text = "売上"
+                                    DirectCast(Member(f, "ButtonOk"), Button).PerformClick()
+                                End Sub)
+        v.ShowGeneralSettingDialog()
+        Assert.False(v.Blocks(0).Legend.Visible)
+        Assert.Equal("凡例タイトル", v.Blocks(0).Legend.Title)
+        Assert.Equal("売上", v.Blocks(0).Title.Caption)
+    End Sub
+
+    <Fact>
+    Public Sub ParameterDialogShowsEachTypesPagesAndWritesThemBack()
+        For Each c In New Object()() {
+            New Object() {BaseSetting.BaseChartType.Bar, "name", "y", "", "", ""},
+            New Object() {BaseSetting.BaseChartType.FloatBar, "name", "y", "z", "", ""},
+            New Object() {BaseSetting.BaseChartType.Line, "name", "y", "", "", ""},
+            New Object() {BaseSetting.BaseChartType.Area, "name", "y", "", "", ""},
+            New Object() {BaseSetting.BaseChartType.Point, "x", "y", "", "", ""},
+            New Object() {BaseSetting.BaseChartType.Bubble, "x", "y", "z", "v", ""},
+            New Object() {BaseSetting.BaseChartType.HighLow, "name", "y", "z", "", ""},
+            New Object() {BaseSetting.BaseChartType.Stock, "x", "y", "z", "v", "name"},
+            New Object() {BaseSetting.BaseChartType.Pie, "name", "y", "", "", ""},
+            New Object() {BaseSetting.BaseChartType.Polar, "x", "y", "", "", ""},
+            New Object() {BaseSetting.BaseChartType.Radar, "y", "name", "", "", ""},
+            New Object() {BaseSetting.BaseChartType.Surface, "x", "y", "z", "", ""}}
+            Dim v = Viewer(Setting(c(0), c(1), c(2), c(3), c(4), c(5)))
+            Dim layer As ChartLayer = v.Blocks(0).Layers(0)
+            Dim pages As Integer = 0
+            Answer(Of Parameter)(Sub(f)
+                                     Dim tabs = DirectCast(Member(DirectCast(Member(f, "ParamPanel"), Panel).Controls(0), "m_tabControl"), TabControl)
+                                     pages = tabs.TabPages.Count
+                                     For Each bar In tabs.Controls.OfType(Of TabPage).SelectMany(Function(p) p.Controls.OfType(Of BarPropertyPage))
+                                         DirectCast(Member(bar, "barWidthPercentTrack"), TrackBar).Value = 55
+                                     Next
+                                     DirectCast(Member(f, "ExecButton"), Control).GetType.GetMethod("PerformClick").Invoke(Member(f, "ExecButton"), Nothing)
+                                 End Sub)
+            Assert.Equal(DialogResult.OK, layer.ShowPropertyDialog())
+            Assert.True(pages > 0, c(0).ToString)
+            If c(0) = BaseSetting.BaseChartType.Bar Then Assert.Equal(55, layer.PropertyBag.Hash(BarSetting.Key_BarWidth))
+            v.Dispose()
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub DataToolsBuildTheirBlocks()
+        Dim ds As DataSheet = Sheet()
+        Dim v = Viewer(Nothing)
+        Dim multi As New MultiTool With {.ColNames = New String() {"name", "x"}}
+        multi.Redraw(ds, v.Blocks)
+        Assert.Equal(New ChartType() {ChartType.CountBar, ChartType.Histgram}, v.Blocks.Cast(Of ChartBlock).Select(Function(b) b.Layers(0).ChartType).ToArray)
+
+        Dim matrix As New MatrixTool With {.ColNames = New String() {"name", "x"}}
+        matrix.Redraw(ds, v.Blocks)
+        Assert.Equal(4, v.Blocks.Count)
+        Assert.Equal(ChartType.Box, v.Blocks(2).Layers(0).ChartType)
+        Assert.Equal(0, v.Blocks(1).Layers.Count)
+
+        ' Box summary: keys sorted, quartiles by index.
+        Dim outliers As Object = Nothing
+        Dim box As DataSheet = SummaryFilter.ApplyBox(ds, "y", "name", outliers)
+        Assert.Equal(New String() {"a", "b", "c"}, box.GetOneCol("Key"))
+        Assert.Equal(New Double() {3, 5, 1}, box.GetOneCol("High"))
+        Assert.Equal(New Double() {2, 4, 1}, box.GetOneCol("Low"))
+
+        ' On a plane z = x + 2y + 1 the mesh lies on the plane.
+        Dim mesh As Array() = GridUtil.GetMeshValue(New Double() {0, 4, 0, 4}, New Double() {0, 0, 4, 4}, New Double() {1, 5, 9, 13}, 4)
+        For i As Integer = 0 To 15
+            Assert.Equal(mesh(2).GetValue(i) + 2 * mesh(3).GetValue(i) + 1, mesh(4).GetValue(i), 6)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SeriesTakeTheSheetsValuesAndLibraryEnumsByName()
+        ' The first layer leads its group and is drawn as a series of its own; the second is stacked.
+        Dim v = Viewer(Setting(BaseSetting.BaseChartType.StackBar, "name", "y,z"))
+        Dim bar = DirectCast(v.PrimitiveChartControl.Charts(0).Series(1), Nevron.NChart.NBarSeries)
+        Assert.Equal(New Double() {3, 1, 2, 5, 4}, bar.Values.Cast(Of Object).Select(Function(o) CDbl(o)).ToArray)
+        Assert.Equal(Nevron.NChart.MultiBarMode.Stacked, bar.MultiBarMode)
+        v.Blocks(0).Layers(1).SetPropertyValue(BarSetting.Key_BarType, BarType.SmoothEdgeBar)
+        v.RedrawImmediate()
+        bar = DirectCast(v.PrimitiveChartControl.Charts(0).Series(1), Nevron.NChart.NBarSeries)
+        Assert.Equal("SmoothEdgeBar", bar.BarStyle.ToString)
     End Sub
 End Class

@@ -239,6 +239,10 @@ Public Class AxisOptionPanel
     End Sub
 
     Private Sub ComboAxisType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboAxisType.SelectedIndexChanged
+        ' Mono raises this event again from Items.Remove, before the entry is gone.
+        Static pruning As Boolean
+        If pruning Then Return
+        pruning = True
         Dim defItem As ComboItem = Me.ComboAxisType.SelectedItem
         Dim str As String
 
@@ -267,6 +271,7 @@ Public Class AxisOptionPanel
             Next idx
         End If
         Me.GroupAxisRange.Text = str
+        pruning = False
 
     End Sub
 
