@@ -93,6 +93,7 @@ Public Class ChartLibTests
     <Fact>
     Public Sub SettingsSaveAndReadAsXmlAndIni()
         Dim v = Viewer(Setting(BaseSetting.BaseChartType.Bar, "name", "y,z"))
+        DirectCast(v.Blocks(0).Axes(2), ChartAxis).Color = Color.Red
         Dim xml As String = IO.Path.Combine(Dir, "chart.xml")
         Dim ini As String = IO.Path.Combine(Dir, "chart.ini")
         v.Save(xml)
@@ -106,6 +107,7 @@ Public Class ChartLibTests
             Assert.Equal(2, r.Blocks(0).Layers.Count)
             Assert.Equal(ChartType.Bar, r.Blocks(0).Layers(1).ChartType)
             Assert.Equal("z", r.Blocks(0).Layers(1).YCol)
+            Assert.Equal(Color.Red.Name, DirectCast(r.Blocks(0).Axes(2), ChartAxis).Color.Name)
         Next
 
         ' A pie section cut from another chart's settings is plotted into a block of its own.

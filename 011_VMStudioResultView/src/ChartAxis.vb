@@ -575,7 +575,7 @@ Public Class ChartAxis
             Return _color.Name
         End Get
         Set(ByVal value As String)
-            Color.FromName(value)
+            _color = Drawing.Color.FromName(value)
         End Set
     End Property
     <DefaultValue(0.1F)> _
@@ -605,7 +605,7 @@ Public Class ChartAxis
             Return _borderColor.Name
         End Get
         Set(ByVal value As String)
-            Color.FromName(value)
+            _borderColor = Drawing.Color.FromName(value)
         End Set
     End Property
     <DefaultValue(2)> _
