@@ -32,6 +32,8 @@ Namespace Global.vmstudioDataViewer
         Private m_types() As Type = New Type() {}
         Private m_cols() As Array = New Array() {}
         Private m_nRow As Integer = 0
+        Private m_selected() As Boolean = New Boolean() {}
+        Private m_showingSelection As Boolean = False
         Private m_showFrontScrn As Boolean = False
         Private m_fontName As String = ""
         Private m_fontSize As String = ""
@@ -158,6 +160,7 @@ Namespace Global.vmstudioDataViewer
         End Function
 
         Private Sub fillGrid()
+            ReDim m_selected(m_nRow - 1)
             Dim table As New DataTable(m_sheetName)
             For c As Integer = 0 To m_titles.Length - 1
                 table.Columns.Add(New DataColumn("c" & c, m_types(c)) With {.Caption = m_titles(c)})
@@ -170,11 +173,20 @@ Namespace Global.vmstudioDataViewer
                 table.Rows.Add(values)
             Next
             grid.DataSource = table
-            For c As Integer = 0 To grid.Columns.Count - 1
+            lblTitle.Text = dsName()
+        End Sub
+
+        ' Rows keep the file's order, so row i of the grid is row i of the sheet.
+        Private Sub grid_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles grid.DataBindingComplete
+            For c As Integer = 0 To Math.Min(grid.Columns.Count, m_titles.Length) - 1
                 grid.Columns(c).HeaderText = m_titles(c)
                 grid.Columns(c).SortMode = DataGridViewColumnSortMode.NotSortable
             Next
-            lblTitle.Text = dsName()
+            m_showingSelection = True
+            For i As Integer = 0 To Math.Min(grid.Rows.Count, m_nRow) - 1
+                grid.Rows(i).Selected = m_selected(i)
+            Next
+            m_showingSelection = False
         End Sub
 #End Region
 
@@ -281,23 +293,53 @@ Namespace Global.vmstudioDataViewer
         End Function
 #End Region
 
+#Region "scripts of 011's data tools"
+        ' Runs a script file on the studio's script engine.
+        Public Sub runScript(ByVal scriptFile As String)
+            Dim sysCmd As String = "", sysRoot As String = "", sysTemp As String = ""
+            Global.vmsDataViewerPanel.clsScriptSheet.readSystemInfo(m_systemInfoFile, sysCmd, sysRoot, sysTemp)
+            Global.vmsDataViewerPanel.modOthers.pub_run_script(scriptFile, sysCmd, sysRoot, 5000000)
+        End Sub
+
+        ' A sheet read from a file the engine wrote, outside the panel; finish_proc releases it.
+        Public Function makeNewSheet(ByVal sheetPath As String) As ctlVmsDataViewer
+            Dim sheet As New ctlVmsDataViewer
+            sheet.loadObject(True, sheetPath, "", Path.GetFileNameWithoutExtension(sheetPath), m_systemInfoFile, False, Nothing)
+            Return sheet
+        End Function
+
+        Public Sub finish_proc()
+            before_closed_by_parent()
+        End Sub
+#End Region
+
 #Region "selection"
+        ' The selection is kept per sheet row and shown on the grid rows once they exist.
         Public Property Selected(ByVal i As Integer) As Boolean
             Get
-                Return grid.Rows(i).Selected
+                Return m_selected(i)
             End Get
             Set(ByVal value As Boolean)
-                grid.Rows(i).Selected = value
+                m_selected(i) = value
+                If i < grid.Rows.Count Then grid.Rows(i).Selected = value
             End Set
         End Property
 
         Public Sub SetNoActiveRow()
+            Array.Clear(m_selected, 0, m_selected.Length)
             grid.ClearSelection()
         End Sub
 
         Public Sub SelectByArray(ByVal rows() As Integer, ByVal doSelect As Boolean)
             For Each i As Integer In rows
-                grid.Rows(i).Selected = doSelect
+                Selected(i) = doSelect
+            Next
+        End Sub
+
+        Private Sub grid_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles grid.SelectionChanged
+            If m_showingSelection Or grid.Rows.Count <> m_nRow Then Exit Sub
+            For i As Integer = 0 To m_nRow - 1
+                m_selected(i) = grid.Rows(i).Selected
             Next
         End Sub
 #End Region
