@@ -353,7 +353,8 @@ Public Class frmOpenFileAndFolderDialog
         Dim pathLayers() As String
         ' "C:/Users/x\" becomes "C:\Users\x", which splits into {"C:", "Users", "x"}. Forward
         ' slashes and a trailing backslash are accepted.
-        pathLayers = Split(Replace(path, "/", "\").Trim("\"c), "\")
+        pathLayers = Split(Replace(path, "/", "\").TrimEnd("\"c), "\")
+        If pathLayers(0) = "" Then pathLayers(0) = "/" 'Unix: the root "/" is the drive node
 
         '比較対象
         Dim compareWith As TreeNodeCollection = TreeView1.Nodes
@@ -407,14 +408,14 @@ Public Class frmOpenFileAndFolderDialog
         For selectedItemIndex = 0 To selectedItemCount - 1
             ' Paths are built from m_currentNode, which is the folder currently listed, not the
             ' tree selection.
-            fileNames(selectedItemIndex) = m_currentNode.Tag.fullname & "\" & ListView1.SelectedItems.Item(selectedItemIndex).Text
+            fileNames(selectedItemIndex) = IO.Path.Combine(m_currentNode.Tag.fullname, ListView1.SelectedItems.Item(selectedItemIndex).Text)
         Next
 
         '＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝＝
         m_OK = True
-        ' Hiding ends ShowDialog, so showOFFD returns m_OK. The form is not disposed and can be
-        ' reused.
-        Me.Hide()
+        ' Closing ends ShowDialog, so showOFFD returns m_OK. A modal form is not disposed and can be
+        ' reused. (Ended by Hide, Mono leaves the calling form disabled.)
+        Me.Close()
 
     End Sub
 
@@ -429,7 +430,7 @@ Public Class frmOpenFileAndFolderDialog
         ReDim fileNames(0)
 
         m_OK = False
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
@@ -491,7 +492,7 @@ Public Class frmOpenFileAndFolderDialog
             If selectedItemCollection.Count = 1 Then
                 Dim selectedItem As String = selectedItemCollection(0).Text
                 ' Files fall through here. Only a folder under the listed folder is opened.
-                If IO.Directory.Exists(m_exploreCurrentNode.Tag.fullname & "\" & selectedItem) = False Then
+                If IO.Directory.Exists(IO.Path.Combine(m_exploreCurrentNode.Tag.fullname, selectedItem)) = False Then
                     Exit Sub
                 End If
                 'ノードを取得する
@@ -580,7 +581,7 @@ Public Class frmOpenFileAndFolderDialog
         Dim selectedItem As String = ListView1.SelectedItems(0).Text
 
         'ただのファイルだったら何もしない
-        If IO.Directory.Exists(m_exploreCurrentNode.Tag.fullname & "\" & selectedItem) = False Then
+        If IO.Directory.Exists(IO.Path.Combine(m_exploreCurrentNode.Tag.fullname, selectedItem)) = False Then
             Exit Sub
         End If
 
@@ -648,7 +649,8 @@ Public Class frmOpenFileAndFolderDialog
 
         ' Splits on "\" only and looks up each segment by key, expanding down to the last folder
         ' in the history.
-        pathLayers = Split(ComboBoxShowFolder.Text, "\")
+        pathLayers = Split(Replace(ComboBoxShowFolder.Text, "/", "\"), "\")
+        If pathLayers(0) = "" Then pathLayers(0) = "/" 'Unix: the root "/" is the drive node
 
         'それぞれのフォルダを展開
         For Each pLayer In pathLayers
