@@ -230,18 +230,43 @@ Public Class ChartLibTests
         Assert.Equal(GetType(OptionDialog), shown)
     End Sub
 
+    ' Ticks a column under an axis row of ChartBaseSettingDialog's grid, as a click on its check box.
+    Private Shared Sub Tick(ByVal grid As DataGridView, ByVal axis As String, ByVal col As String)
+        Dim rows As List(Of DataGridViewRow) = grid.Rows.Cast(Of DataGridViewRow).ToList
+        Dim axes As String() = {"X", "Y", "Z", "V", "W", "U"}
+        Dim i As Integer = rows.FindIndex(Function(r) Equals(r.Cells(1).Value, axis)) + 1
+        While Not Equals(rows(i).Cells(2).Value, col)
+            Assert.DoesNotContain(rows(i).Cells(1).Value, axes)
+            i += 1
+        End While
+        grid.CurrentCell = rows(i).Cells(1)
+        Member(grid, "OnCellContentClick", New DataGridViewCellEventArgs(1, i))
+    End Sub
+
+    Private Shared Sub Press(ByVal button As Object)
+        button.GetType.GetMethod("PerformClick").Invoke(button, Nothing)
+    End Sub
+
     <Fact>
-    Public Sub ChartBaseSettingDialogBuildsTheLayers()
-        Dim bs As BaseSetting = Setting(BaseSetting.BaseChartType.Bar, "name", "y, z")
-        Dim dlg As New ChartBaseSettingDialog(bs)
-        Dim ds As DataSheet = Sheet()
-        dlg.SetColumns(ds.Titles, Enumerable.Range(0, ds.nCol).Select(Function(i) ds.colType(i)).ToArray)
-        Member(dlg, "GraphTypeCombo").Text = BaseSetting.GetBaseChartTypeStr(BaseSetting.BaseChartType.Line)
-        Answer(Of ChartBaseSettingDialog)(Sub(f) DirectCast(Member(f, "Exec_Button"), Control).GetType.GetMethod("PerformClick").Invoke(Member(f, "Exec_Button"), Nothing))
-        Assert.Equal(DialogResult.OK, dlg.ShowDialog())
-        Assert.Equal(BaseSetting.BaseChartType.Line, bs.ChartType)
-        Assert.Equal(2, bs.layeres.Length)
-        Assert.Equal("z", bs.layeres(1).propList(LayerSettingBase.Key_YCol))
+    Public Sub ChartBaseSettingDialogTakesTypeAndColumns()
+        Dim v = Viewer(Nothing)
+        Answer(Of ChartBaseSettingDialog)(Sub(f)
+                                              Member(f, "GraphTypeCombo").Text = BaseSetting.GetBaseChartTypeStr(BaseSetting.BaseChartType.Line)
+                                              Press(Member(f, "tenkaiButton"))
+                                              Application.DoEvents()
+                                              Dim grid = DirectCast(Member(f, "ColSelectGrid"), DataGridView)
+                                              Tick(grid, "X", "name")
+                                              Tick(grid, "Y", "y")
+                                              Tick(grid, "Y", "z")
+                                              Press(Member(f, "Exec_Button"))
+                                          End Sub)
+        Assert.True(v.ShowFirstDialog())
+        v.RedrawImmediate()
+        Dim layers As ChartLayerCollection = v.Blocks(0).Layers
+        Assert.Equal(2, layers.Count)
+        Assert.Equal(ChartType.Line, layers(1).ChartType)
+        Assert.Equal("name", layers(1).XCol)
+        Assert.Equal("z", layers(1).YCol)
     End Sub
 
     <Fact>
