@@ -7,6 +7,15 @@ Public Class ChartLibTests
 
     Private Shared ReadOnly Dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "chartlib")
 
+    ' The studio's sheets also carry their name, which plot commands refer to. The viewer tells
+    ' sheets by their type's name, so this one keeps it.
+    Private Class DataSheet
+        Inherits VMStudio.ResultView.DataSheet
+        Public Function dsName() As String
+            Return "d1"
+        End Function
+    End Class
+
     Private Shared Function Sheet() As DataSheet
         IO.Directory.CreateDirectory(Dir)
         Dim path As String = IO.Path.Combine(Dir, "sheet.csv")
@@ -110,11 +119,17 @@ Public Class ChartLibTests
             Assert.Equal(Color.Red.Name, DirectCast(r.Blocks(0).Axes(2), ChartAxis).Color.Name)
         Next
 
-        ' A pie section cut from another chart's settings is plotted into a block of its own.
+        ' Another chart's settings as plot commands: a pie section is plotted into a block of its own.
         Dim pie = Viewer(Setting(BaseSetting.BaseChartType.Pie, "name", "y"))
-        pie.Save(ini, True)
-        Dim section As String = New XmlParse().TrimIniString(IO.File.ReadAllText(ini), 0, 0, False)
-        Assert.True(v.PlotByString(section))
+        Dim cmd As String = Nothing
+        Dim key As Integer = 4
+        Dim param As String = pie.GetParameter(key, cmd)
+        Assert.Equal("plot(""d1"", vmsViewerNo, ""Chart4"", 4);" & vbCrLf, cmd)
+        Assert.Equal(5, key)
+        Assert.Contains("key=4", param)
+        Dim ifo As String = IO.Path.Combine(Dir, "plot.ifo")
+        IO.File.WriteAllText(ifo, param, Text.Encoding.GetEncoding("shift-jis"))
+        Assert.True(v.Plot(ifo))
         Assert.Equal(2, v.Blocks.Count)
         Assert.Equal(ChartType.Pie, v.Blocks(1).Layers(0).ChartType)
     End Sub
@@ -333,7 +348,7 @@ Public Class ChartLibTests
 
         ' Box summary: keys sorted, quartiles by index.
         Dim outliers As Object = Nothing
-        Dim box As DataSheet = SummaryFilter.ApplyBox(ds, "y", "name", outliers)
+        Dim box As VMStudio.ResultView.DataSheet = SummaryFilter.ApplyBox(ds, "y", "name", outliers)
         Assert.Equal(New String() {"a", "b", "c"}, box.GetOneCol("Key"))
         Assert.Equal(New Double() {3, 5, 1}, box.GetOneCol("High"))
         Assert.Equal(New Double() {2, 4, 1}, box.GetOneCol("Low"))
