@@ -39,6 +39,8 @@ Partial Class ChartViewer
         _drawTool = Nothing
         _Frame = Nothing
         _icon = Nothing
+        ' A timer still running would tick into the disposed viewer.
+        _resizeTimer.Stop() : _redrawTimer.Stop() : TimerScatter.Stop()
         _resizeTimer = Nothing
         _redrawTimer = Nothing
         _targetLegend = Nothing
