@@ -82,6 +82,7 @@ Public Class ChartsViewerControl
     End Sub
 
     ' データシートを対象とするチャートを作る。toDisplay なら設定ダイアログを出し、キャンセルなら Nothing
+    ' params（ScriptEnvDefinition.txt の __Viewer_ 行）を受け取るチャートのメンバーはない
     Public Function CreateNewChart(ByVal dataSheet As vmstudioDataViewer.ctlVmsDataViewer, ByVal toDisplay As Boolean, ByVal params As Hashtable) As ChartViewer
         Dim chart As New ChartViewer
         chart.DataSheet = dataSheet
@@ -89,16 +90,6 @@ Public Class ChartsViewerControl
         chart.HelpFile = m_helpPath
         chart.HelpContextID = m_helpContextID
         chart.TimerTick = m_timerTick
-        If Not params Is Nothing Then
-            ' ScriptEnvDefinition.txt の __Viewer_<プロパティ>=<値> をチャートに設定する
-            For Each key As String In params.Keys
-                Try
-                    CallByName(chart, key, CallType.Let, params(key))
-                Catch ex As Exception
-                    Trace.WriteLine(Date.Now & ": __Viewer_" & key & " を設定できません")
-                End Try
-            Next
-        End If
         If toDisplay AndAlso Not chart.ShowFirstDialog() Then
             chart.Dispose()
             Return Nothing
