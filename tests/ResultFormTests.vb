@@ -119,7 +119,7 @@ Public Class ResultFormTests
         WhileModal("ChartBaseSettingDialog", Sub(d)
                                                  CType(d.Controls.Find("ColSelectGrid", True)(0), Infragistics.Win.UltraWinGrid.UltraGrid).Rows(1).Cells("選択列").Value = "y"
                                                  Click(d, "Exec_Button")
-                                             End Sub, Sub() v.added_menu_click(New MenuItem("新規チャート作成"), v.GetPanel().search_by_name("d1")))
+                                             End Sub, Sub() v.GetPanel().search_by_name("d1").ContextMenu1.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "新規チャート作成").PerformClick())
         Dim c As ChartViewer = v.GetChartSet().GetChartList().Cast(Of ChartViewer)().Single()
         Assert.Equal("y", c.Blocks(0).Layers(0).PropertyBag.Hash("YCol"))
         f.Close()
