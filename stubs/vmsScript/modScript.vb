@@ -9,10 +9,13 @@ Imports System.Text
 ''' <summary>
 ''' Stand-in for the studio's script engine vmsScript.exe, which 015's modOthers.pub_run_script
 ''' starts as: vmsScript.exe "system root" "script file" memory-size call-tag.
-''' It runs only what the data-handling scripts use, one statement a line ending in ";" (other
-''' lines, such as the parameter block, and sys_proc(...) are skipped): name=expr;,
+''' It runs only what the data-handling scripts and 011's chart scripts use, one statement a line
+''' ending in ";" (other lines, such as the parameter block, are skipped): name=expr;,
 ''' name("column")=expr; and calls. Functions: read_file, dump_to_file, sel, belong, cbind,
-''' select_col, summary, cross; a table's column table("name"); {"a","b"} lists; numbers, strings,
+''' select_col, summary, cross, sort, hist, paste, as.string, as.real, nrow, ncol, transpose and
+''' sys_proc(key, input, ?output) for the summary icon (function=集計) of the parameter block with
+''' that key; a table's column table("name"), its columns table("a","b") or table({1:3});
+''' {"a","b"} lists of names, {1, 2:4} lists of numbers; numbers, strings,
 ''' + - * / > >= == < <= != and or. Sheets are comma-separated Shift-JIS text with a title line.
 ''' At the end it writes "script file".ans: empty, or the error text.
 ''' </summary>
@@ -20,6 +23,8 @@ Module modScript
     Private ReadOnly sjis As Encoding = Encoding.GetEncoding("shift-jis")
     Private ReadOnly inv As CultureInfo = CultureInfo.InvariantCulture
     Private ReadOnly vars As New Dictionary(Of String, Object)
+    ' The parameter blocks of the script (name=value lines after "##======== Parameter ...").
+    Private ReadOnly blocks As New List(Of Dictionary(Of String, String))
     Private tokens As List(Of String)
     Private pos As Integer
 
@@ -54,9 +59,22 @@ Module modScript
     Function Main(ByVal args() As String) As Integer
         Dim msg As String = ""
         Try
-            For Each line As String In File.ReadAllLines(args(1), sjis)
+            Dim lines() As String = File.ReadAllLines(args(1), sjis)
+            Dim block As Dictionary(Of String, String) = Nothing
+            For Each line As String In lines
                 line = Trim(line)
-                If line.EndsWith(";") And Not line.StartsWith("sys_proc(") And Not line.StartsWith("#") And Not line.StartsWith("//") Then
+                If line.StartsWith("##======== Parameter") Then
+                    block = New Dictionary(Of String, String)
+                    blocks.Add(block)
+                ElseIf line.StartsWith("##======== Script") Then
+                    block = Nothing
+                ElseIf block IsNot Nothing And line.Contains("=") And Not line.StartsWith("#") And Not line.EndsWith(";") Then
+                    block(line.Substring(0, line.IndexOf("="))) = line.Substring(line.IndexOf("=") + 1)
+                End If
+            Next
+            For Each line As String In lines
+                line = Trim(line)
+                If line.EndsWith(";") And Not line.StartsWith("#") And Not line.StartsWith("//") Then
                     runStatement(line.Substring(0, line.Length - 1))
                 End If
             Next
@@ -71,12 +89,14 @@ Module modScript
         tokens = tokenize(s)
         pos = 0
         Dim eq As Integer = tokens.IndexOf("=")
-        If eq = 1 Then
+        If tokens(0) = "sys_proc" Then
+            sysProc()
+        ElseIf eq = 1 Then
             pos = 2
             vars(tokens(0)) = parseExpr()
         ElseIf eq = 4 AndAlso tokens(1) = "(" AndAlso tokens(3) = ")" Then
             pos = 5
-            vars(tokens(0)) = New NamedCol With {.Name = unquote(tokens(2)), .Values = parseExpr()}
+            vars(tokens(0)) = New NamedCol With {.Name = unquote(tokens(2)), .Values = column(parseExpr())}
         Else
             parseExpr()
         End If
@@ -191,13 +211,24 @@ Module modScript
             expect(")")
             Return v
         ElseIf t = "{" Then
-            Dim list As New List(Of String)
+            Dim list As New List(Of Object)
             While peek() <> "}"
-                list.Add(unquote(take()))
+                Dim v As Object = parseExpr()
+                If peek() = ":" Then
+                    take()
+                    Dim last As Double = parseExpr()
+                    For x As Double = v To last
+                        list.Add(x)
+                    Next
+                Else
+                    list.Add(v)
+                End If
                 If peek() = "," Then take()
             End While
             take()
-            Return list
+            ' A list of names stays a list of strings; a list of numbers is a column.
+            If list.All(Function(o) TypeOf o Is String) Then Return list.Cast(Of String).ToList()
+            Return list.ToArray()
         ElseIf t.StartsWith("""") Then
             Return unquote(t)
         ElseIf Double.TryParse(t, NumberStyles.Float, inv, d) Then
@@ -234,6 +265,48 @@ Module modScript
         Return result
     End Function
 
+    ' A named column's values; any other value as it is.
+    Private Function column(ByVal v As Object) As Object
+        If TypeOf v Is NamedCol Then Return CType(v, NamedCol).Values
+        Return v
+    End Function
+
+    ' A named column as a table of that one column.
+    Private Function toTable(ByVal v As Object) As Table
+        If TypeOf v Is Table Then Return v
+        Dim t As New Table
+        t.Add(v.Name, v.Values)
+        Return t
+    End Function
+
+    ' Numbers compare as numbers, anything with a string as strings.
+    Private Function compareValues(ByVal a As Object, ByVal b As Object) As Integer
+        If TypeOf a Is String Or TypeOf b Is String Then Return String.CompareOrdinal(CStr(a), CStr(b))
+        Return CDbl(a).CompareTo(CDbl(b))
+    End Function
+
+    Private Function toText(ByVal v As Object) As String
+        Return If(TypeOf v Is Double, CDbl(v).ToString("R", inv), CStr(v))
+    End Function
+
+    Private Function toReal(ByVal v As Object) As Object
+        Return If(TypeOf v Is String, Double.Parse(v, NumberStyles.Float, inv), CDbl(v))
+    End Function
+
+    ' Each value of a table, a column or a single value through conv.
+    Private Function convert(ByVal v As Object, ByVal conv As Func(Of Object, Object)) As Object
+        v = column(v)
+        If TypeOf v Is Table Then
+            Dim t As Table = v, result As New Table
+            For c As Integer = 0 To t.Cols.Count - 1
+                result.Add(t.Names(c), t.Cols(c).Select(conv).ToArray())
+            Next
+            Return result
+        End If
+        If TypeOf v Is Object() Then Return CType(v, Object()).Select(conv).ToArray()
+        Return conv(v)
+    End Function
+
     Private Function scalar(ByVal op As String, ByVal a As Object, ByVal b As Object) As Object
         Select Case op
             Case "and" : Return CBool(a) And CBool(b)
@@ -243,12 +316,7 @@ Module modScript
             Case "*" : Return CDbl(a) * CDbl(b)
             Case "/" : Return CDbl(a) / CDbl(b)
         End Select
-        Dim c As Integer
-        If TypeOf a Is String Or TypeOf b Is String Then
-            c = String.CompareOrdinal(CStr(a), CStr(b))
-        Else
-            c = CDbl(a).CompareTo(CDbl(b))
-        End If
+        Dim c As Integer = compareValues(a, b)
         Select Case op
             Case ">" : Return c > 0
             Case ">=" : Return c >= 0
@@ -260,8 +328,8 @@ Module modScript
     End Function
 
     Private Function callFunction(ByVal name As String, ByVal args As List(Of Object)) As Object
-        If vars.ContainsKey(name) AndAlso TypeOf vars(name) Is Table Then
-            Return CType(vars(name), Table).Col(args(0))
+        If vars.ContainsKey(name) AndAlso (TypeOf vars(name) Is Table Or TypeOf vars(name) Is NamedCol) Then
+            Return columns(toTable(vars(name)), args)
         End If
         Select Case name
             Case "read_file" : Return readTable(args(0))
@@ -269,7 +337,7 @@ Module modScript
             Case "sel" : Return sel(args(0), args(1))
             Case "belong"
                 Dim list As List(Of String) = args(1)
-                Return CType(args(0), Object()).Select(Function(v) CObj(list.Contains(CStr(v)))).ToArray()
+                Return CType(column(args(0)), Object()).Select(Function(v) CObj(list.Contains(CStr(v)))).ToArray()
             Case "cbind" : Return cbind(args)
             Case "select_col"
                 Dim t As New Table
@@ -279,6 +347,16 @@ Module modScript
                 Return t
             Case "summary" : Return summary(args(0), args(1), args(2), args(3))
             Case "cross" : Return cross(args(0), args(1))
+            Case "sort" : Return sort(args(0), args(1), args(2))
+            Case "hist" : Return hist(column(args(0)), args(1), args(2), args(3))
+            Case "paste"
+                Dim n As Integer = args.Select(Function(a) column(a)).OfType(Of Object()).Select(Function(a) a.Length).DefaultIfEmpty(1).Max()
+                Return Enumerable.Range(0, n).Select(Function(r) CObj(String.Concat(args.Select(Function(a) toText(If(TypeOf column(a) Is Object(), column(a)(r), a)))))).ToArray()
+            Case "as.string" : Return convert(args(0), Function(v) toText(v))
+            Case "as.real" : Return convert(args(0), Function(v) toReal(v))
+            Case "nrow" : Return CDbl(toTable(args(0)).nRow)
+            Case "ncol" : Return CDbl(toTable(args(0)).Cols.Count)
+            Case "transpose" : Return transpose(toTable(args(0)))
         End Select
         Throw New Exception("関数(" & name & ")がありません")
     End Function
@@ -340,17 +418,114 @@ Module modScript
         Return result
     End Function
 
-    ' The table's columns followed by the named columns (a single value fills its column).
+    ' The columns of the tables and the named columns in order (a single value fills its column
+    ' down the first table's rows).
     Private Function cbind(ByVal args As List(Of Object)) As Table
-        Dim t As Table = args(0)
+        Dim n As Integer = args.OfType(Of Table).Select(Function(t) t.nRow).FirstOrDefault()
         Dim result As New Table
-        result.Names.AddRange(t.Names)
-        result.Cols.AddRange(t.Cols)
-        For i As Integer = 1 To args.Count - 1
-            Dim nc As NamedCol = args(i)
-            Dim values() As Object = TryCast(nc.Values, Object())
-            If values Is Nothing Then values = Enumerable.Repeat(nc.Values, t.nRow).ToArray()
-            result.Add(nc.Name, values)
+        For Each arg As Object In args
+            If TypeOf arg Is Table Then
+                result.Names.AddRange(CType(arg, Table).Names)
+                result.Cols.AddRange(CType(arg, Table).Cols)
+            Else
+                Dim nc As NamedCol = arg
+                Dim values() As Object = TryCast(nc.Values, Object())
+                If values Is Nothing Then values = Enumerable.Repeat(nc.Values, n).ToArray()
+                result.Add(nc.Name, values)
+            End If
+        Next
+        Return result
+    End Function
+
+    ' table("a") is the named column a; table("a","b"), table({"a","b"}) and table({1:2}) (column
+    ' numbers from 1) are a table of those columns.
+    Private Function columns(ByVal t As Table, ByVal args As List(Of Object)) As Object
+        If args.Count = 1 AndAlso TypeOf args(0) Is String Then Return New NamedCol With {.Name = args(0), .Values = t.Col(args(0))}
+        Dim result As New Table
+        For Each arg As Object In args
+            For Each c As Object In If(TypeOf arg Is String, New Object() {arg}, arg)
+                Dim i As Integer = If(TypeOf c Is String, t.Names.IndexOf(c), CInt(c) - 1)
+                If i < 0 Or i >= t.Cols.Count Then Throw New Exception("列(" & CStr(c) & ")がありません")
+                result.Add(t.Names(i), t.Cols(i))
+            Next
+        Next
+        Return result
+    End Function
+
+    ' sys_proc(key, inputs, ?outputs) runs the process icon of the parameter block with that key.
+    ' Only the summary icon's item counter is run here: the output holds the key columns, the
+    ' counted column and 件数 for each combination. Other icons (the data handling's) have their
+    ' statements after the block, which run as they stand.
+    Private Sub sysProc()
+        pos = 2
+        Dim key As String = take()
+        Dim inputs As New List(Of String), outputs As New List(Of String)
+        While peek() <> ")"
+            expect(",")
+            If peek() = "?" Then
+                take()
+                outputs.Add(take())
+            Else
+                inputs.Add(take())
+            End If
+        End While
+        take()
+        Dim block As Dictionary(Of String, String) = blocks.Find(Function(b) b.ContainsKey("key") AndAlso Trim(b("key")) = key)
+        If block Is Nothing OrElse Not block.ContainsKey("function") OrElse block("function") <> "集計" Then Exit Sub
+        If block("集計方法") <> "項目カウンタ" Or block("結果形式") <> "リスト" Then
+            Throw New Exception("集計(" & block("集計方法") & ", " & block("結果形式") & ")がありません")
+        End If
+        Dim keys As New List(Of String)(Split(block("集計キー列名") & "," & block("集計対象列名"), ",").Select(Function(s) Trim(s)).Where(Function(s) s <> ""))
+        vars(outputs(0)) = summary(vars(inputs(0)), keys, New List(Of String), New List(Of String) From {"件数"})
+    End Sub
+
+    ' Rows in the order of column col (from 1): ascending for order 0, descending for 1; rows that
+    ' tie keep their order.
+    Private Function sort(ByVal t As Table, ByVal col As Integer, ByVal order As Integer) As Table
+        Dim key() As Object = t.Cols(col - 1)
+        Dim cmp As IComparer(Of Integer) = Comparer(Of Integer).Create(Function(a, b) compareValues(key(a), key(b)))
+        Dim rows() As Integer = Enumerable.Range(0, t.nRow).ToArray()
+        rows = If(order = 0, rows.OrderBy(Function(r) r, cmp), rows.OrderByDescending(Function(r) r, cmp)).ToArray()
+        Dim result As New Table
+        For c As Integer = 0 To t.Cols.Count - 1
+            Dim values() As Object = t.Cols(c)
+            result.Add(t.Names(c), rows.Select(Function(r) values(r)).ToArray())
+        Next
+        Return result
+    End Function
+
+    ' hist(column, "刻み数", n, {min, max}): n bins of equal width from min to max, each with its
+    ' lower bound, upper bound and the count of values in it (a bin holds its lower bound, the
+    ' last one max too; values outside min to max are not counted).
+    Private Function hist(ByVal values() As Object, ByVal mode As String, ByVal n As Integer, ByVal range() As Object) As Table
+        If mode <> "刻み数" Then Throw New Exception("hist(" & mode & ")がありません")
+        Dim min As Double = range(0), max As Double = range(1)
+        Dim width As Double = (max - min) / n
+        Dim counts(n - 1) As Object
+        For i As Integer = 0 To n - 1
+            counts(i) = 0
+        Next
+        For Each v As Object In values
+            Dim d As Double = toReal(v)
+            If min <= d And d <= max Then
+                Dim i As Integer = If(width = 0, 0, Math.Min(CInt(Math.Floor((d - min) / width)), n - 1))
+                counts(i) += 1
+            End If
+        Next
+        Dim result As New Table
+        result.Add("下限", Enumerable.Range(0, n).Select(Function(i) CObj(min + width * i)).ToArray())
+        result.Add("上限", Enumerable.Range(0, n).Select(Function(i) CObj(If(i = n - 1, max, min + width * (i + 1)))).ToArray())
+        result.Add("度数", counts)
+        Return result
+    End Function
+
+    ' The first column's values name the new columns; the new first column, under the first
+    ' column's name, holds the names of the other columns.
+    Private Function transpose(ByVal t As Table) As Table
+        Dim result As New Table
+        result.Add(t.Names(0), t.Names.Skip(1).Cast(Of Object).ToArray())
+        For r As Integer = 0 To t.nRow - 1
+            result.Add(toText(t.Cols(0)(r)), t.Cols.Skip(1).Select(Function(c) c(r)).ToArray())
         Next
         Return result
     End Function
