@@ -57,9 +57,10 @@ Public Class ChartScriptTests
     Public Sub HistogramBubbleCountsPairs()
         ' The matrix's block below the diagonal: X name, Y kind; the engine's counts (a,q) 1, (a,p) 2,
         ' (b,q) 2 (sorted by name, then kind descending).
-        Dim v = Viewer(Setting(BaseSetting.BaseChartType.Matrix, "name, kind"))
-        Assert.Equal(ChartType.HistBubble, v.Blocks(2).Layers(0).ChartType)
-        Dim bubbles = DirectCast(v.PrimitiveChartControl.Charts(2).Series(1), NShapeSeries)
+        Dim v = Viewer(Setting(BaseSetting.BaseChartType.Matrix, "name, kind, x"))
+        Assert.Equal(ChartType.HistBubble, v.Blocks(3).Layers(0).ChartType)
+        Assert.Equal(ChartType.Box, v.Blocks(6).Layers(0).ChartType)
+        Dim bubbles = DirectCast(v.PrimitiveChartControl.Charts(3).Series(1), NShapeSeries)
         Assert.Equal(New Object() {0.0, 0.0, 1.0}, bubbles.XValues.ToArray())
         Assert.Equal(New Object() {1.0, 0.0, 1.0}, bubbles.Values.ToArray())
         Assert.Equal(bubbles.XSizes(1), bubbles.XSizes(2))

@@ -256,6 +256,11 @@ Namespace Global.vmstudioDataViewer
             Return GetOneColQuick(colNameIndex(colName))
         End Function
 
+        ' 011's box, polar and radar charts read a column by name through GetOneCol.
+        Public Function GetOneCol(ByVal colName As String) As Array
+            Return GetOneColQuick(colName)
+        End Function
+
         ' The distinct values in sorted order, with their counts in n. Both arrays have one spare
         ' slot at the end.
         Public Function getOneColLevel(ByVal colName As String, ByRef n() As Integer) As Array

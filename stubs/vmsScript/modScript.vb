@@ -349,9 +349,7 @@ Module modScript
             Case "cross" : Return cross(args(0), args(1))
             Case "sort" : Return sort(args(0), args(1), args(2))
             Case "hist" : Return hist(column(args(0)), args(1), args(2), args(3))
-            Case "paste"
-                Dim n As Integer = args.Select(Function(a) column(a)).OfType(Of Object()).Select(Function(a) a.Length).DefaultIfEmpty(1).Max()
-                Return Enumerable.Range(0, n).Select(Function(r) CObj(String.Concat(args.Select(Function(a) toText(If(TypeOf column(a) Is Object(), column(a)(r), a)))))).ToArray()
+            Case "paste" : Return paste(args)
             Case "as.string" : Return convert(args(0), Function(v) toText(v))
             Case "as.real" : Return convert(args(0), Function(v) toReal(v))
             Case "nrow" : Return CDbl(toTable(args(0)).nRow)
@@ -401,8 +399,7 @@ Module modScript
         For r As Integer = 0 To t.nRow - 1
             Dim cells(t.Cols.Count - 1) As String
             For c As Integer = 0 To t.Cols.Count - 1
-                Dim v As Object = t.Cols(c)(r)
-                cells(c) = If(TypeOf v Is Double, CDbl(v).ToString("R", inv), CStr(v))
+                cells(c) = toText(t.Cols(c)(r))
             Next
             sb.AppendLine(String.Join(",", cells))
         Next
@@ -416,6 +413,13 @@ Module modScript
             result.Add(t.Names(c), Enumerable.Range(0, t.nRow).Where(Function(r) CBool(cond(r))).Select(Function(r) col(r)).ToArray())
         Next
         Return result
+    End Function
+
+    ' paste(a, b, ...): the values joined row by row, a single value in every row.
+    Private Function paste(ByVal args As List(Of Object)) As Object()
+        Dim cols As List(Of Object) = args.Select(Function(a) column(a)).ToList()
+        Dim n As Integer = cols.OfType(Of Object()).Select(Function(c) c.Length).DefaultIfEmpty(1).Max()
+        Return Enumerable.Range(0, n).Select(Function(r) CObj(String.Concat(cols.Select(Function(c) toText(If(TypeOf c Is Object(), c(r), c)))))).ToArray()
     End Function
 
     ' The columns of the tables and the named columns in order (a single value fills its column
