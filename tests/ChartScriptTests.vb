@@ -25,8 +25,12 @@ Public Class ChartScriptTests
         Dim v As New ChartViewer
         v.Size = New Size(400, 300)
         v.DataSheet = ds
-        v.CreateLayerByBaseSetting(bs)
-        v.RedrawImmediate()
+        Try
+            v.CreateLayerByBaseSetting(bs)
+            v.RedrawImmediate()
+        Finally
+            closer.Dispose()
+        End Try
         Return v
     End Function
 
@@ -55,8 +59,8 @@ Public Class ChartScriptTests
 
     <Fact>
     Public Sub HistogramBubbleCountsPairs()
-        ' The matrix's block below the diagonal: X name, Y kind; the engine's counts (a,q) 1, (a,p) 2,
-        ' (b,q) 2 (sorted by name, then kind descending).
+        ' Block (kind, name) of the matrix: X name, Y kind, from the engine's counts (a,q) 1, (a,p) 2,
+        ' (b,q) 2 (sorted by name, then kind descending). A text column against x gives a box.
         Dim v = Viewer(Setting(BaseSetting.BaseChartType.Matrix, "name, kind, x"))
         Assert.Equal(ChartType.HistBubble, v.Blocks(3).Layers(0).ChartType)
         Assert.Equal(ChartType.Box, v.Blocks(6).Layers(0).ChartType)
