@@ -505,10 +505,7 @@ Module modScript
         If mode <> "刻み数" Then Throw New Exception("hist(" & mode & ")がありません")
         Dim min As Double = range(0), max As Double = range(1)
         Dim width As Double = (max - min) / n
-        Dim counts(n - 1) As Object
-        For i As Integer = 0 To n - 1
-            counts(i) = 0
-        Next
+        Dim counts(n - 1) As Integer
         For Each v As Object In values
             Dim d As Double = toReal(v)
             If min <= d And d <= max Then
@@ -519,7 +516,7 @@ Module modScript
         Dim result As New Table
         result.Add("下限", Enumerable.Range(0, n).Select(Function(i) CObj(min + width * i)).ToArray())
         result.Add("上限", Enumerable.Range(0, n).Select(Function(i) CObj(If(i = n - 1, max, min + width * (i + 1)))).ToArray())
-        result.Add("度数", counts)
+        result.Add("度数", counts.Select(Function(c) CObj(c)).ToArray())
         Return result
     End Function
 
