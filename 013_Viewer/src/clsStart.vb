@@ -275,7 +275,7 @@ Public Class clsStart
         If m_panel Is Nothing Then
             Exit Sub
         End If
-        m_panel.add_one_sheet(sheetPath, sheetName, sheetAtr, 0, 0, fontSize, fontStyle)
+        m_panel.add_one_sheet(sheetPath, sheetName, sheetAtr, 0, fontName, fontSize, fontStyle)
     End Sub
 
     'add_one_sheet_by_script is called from script
