@@ -117,6 +117,7 @@ Public Class ChartsViewerControl
             AddHandler cv.MouseDown, AddressOf chart_MouseDown
             If toDisplay Then SetCurrent(cv)
         End If
+        If Not m_changeViewMode Is Nothing Then m_changeViewMode.Invoke(ViewMode.showBoth)
         Relayout()
         Return True
     End Function
