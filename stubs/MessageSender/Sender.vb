@@ -5,7 +5,7 @@
 ' each command read from standard input into txtCtlMsg on the form's thread. The program is named
 ' by the environment variable SENDER_PROGRAM; commands are blocks of lines parted by a blank line,
 ' each block's lines joined with LF, the form processMsg reads; a block "#click NAME" presses the
-' form's button NAME instead.
+' form's button NAME instead, and "#close TITLE" closes the program's window of that title.
 Module Sender
     Private commands() As String
 
@@ -39,7 +39,10 @@ Module Sender
             Dim click As Boolean = cmd.StartsWith("#click ")
             Dim target As Control = form.Controls.Find(If(click, cmd.Substring(7), "txtCtlMsg"), True)(0)
             Try
-                If click Then
+                If cmd.StartsWith("#close ") Then
+                    ' The program's window of that title closes, as the user's close (WM_CLOSE) would.
+                    form.Invoke(Sub() Application.OpenForms.Cast(Of Form)().First(Function(f) f.Text = cmd.Substring(7)).Close())
+                ElseIf click Then
                     ' The control's own OnClick, as a user's click (PerformClick skips a form shown hidden).
                     form.Invoke(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {EventArgs.Empty}))
                 Else
