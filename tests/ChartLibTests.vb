@@ -7,6 +7,15 @@ Public Class ChartLibTests
 
     Private Shared ReadOnly Dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "chartlib")
 
+    ' The studio's sheets also carry their name, which plot commands refer to. The viewer tells
+    ' sheets by their type's name, so this one keeps it.
+    Private Class DataSheet
+        Inherits VMStudio.ResultView.DataSheet
+        Public Function dsName() As String
+            Return "d1"
+        End Function
+    End Class
+
     Private Shared Function Sheet() As DataSheet
         IO.Directory.CreateDirectory(Dir)
         Dim path As String = IO.Path.Combine(Dir, "sheet.csv")
@@ -110,11 +119,17 @@ Public Class ChartLibTests
             Assert.Equal(Color.Red.Name, DirectCast(r.Blocks(0).Axes(2), ChartAxis).Color.Name)
         Next
 
-        ' A pie section cut from another chart's settings is plotted into a block of its own.
+        ' Another chart's settings as plot commands: a pie section is plotted into a block of its own.
         Dim pie = Viewer(Setting(BaseSetting.BaseChartType.Pie, "name", "y"))
-        pie.Save(ini, True)
-        Dim section As String = New XmlParse().TrimIniString(IO.File.ReadAllText(ini), 0, 0, False)
-        Assert.True(v.PlotByString(section))
+        Dim cmd As String = Nothing
+        Dim key As Integer = 4
+        Dim param As String = pie.GetParameter(key, cmd)
+        Assert.Equal("plot(""d1"", vmsViewerNo, ""Chart4"", 4);" & vbCrLf, cmd)
+        Assert.Equal(5, key)
+        Assert.Contains("key=4", param)
+        Dim ifo As String = IO.Path.Combine(Dir, "plot.ifo")
+        IO.File.WriteAllText(ifo, param, Text.Encoding.GetEncoding("shift-jis"))
+        Assert.True(v.Plot(ifo))
         Assert.Equal(2, v.Blocks.Count)
         Assert.Equal(ChartType.Pie, v.Blocks(1).Layers(0).ChartType)
     End Sub
@@ -230,18 +245,43 @@ Public Class ChartLibTests
         Assert.Equal(GetType(OptionDialog), shown)
     End Sub
 
+    ' Ticks a column under an axis row of ChartBaseSettingDialog's grid, as a click on its check box.
+    Private Shared Sub Tick(ByVal grid As DataGridView, ByVal axis As String, ByVal col As String)
+        Dim rows As List(Of DataGridViewRow) = grid.Rows.Cast(Of DataGridViewRow).ToList
+        Dim axes As String() = {"X", "Y", "Z", "V", "W", "U"}
+        Dim i As Integer = rows.FindIndex(Function(r) Equals(r.Cells(1).Value, axis)) + 1
+        While Not Equals(rows(i).Cells(2).Value, col)
+            Assert.DoesNotContain(rows(i).Cells(1).Value, axes)
+            i += 1
+        End While
+        grid.CurrentCell = rows(i).Cells(1)
+        Member(grid, "OnCellContentClick", New DataGridViewCellEventArgs(1, i))
+    End Sub
+
+    Private Shared Sub Press(ByVal button As Object)
+        button.GetType.GetMethod("PerformClick").Invoke(button, Nothing)
+    End Sub
+
     <Fact>
-    Public Sub ChartBaseSettingDialogBuildsTheLayers()
-        Dim bs As BaseSetting = Setting(BaseSetting.BaseChartType.Bar, "name", "y, z")
-        Dim dlg As New ChartBaseSettingDialog(bs)
-        Dim ds As DataSheet = Sheet()
-        dlg.SetColumns(ds.Titles, Enumerable.Range(0, ds.nCol).Select(Function(i) ds.colType(i)).ToArray)
-        Member(dlg, "GraphTypeCombo").Text = BaseSetting.GetBaseChartTypeStr(BaseSetting.BaseChartType.Line)
-        Answer(Of ChartBaseSettingDialog)(Sub(f) DirectCast(Member(f, "Exec_Button"), Control).GetType.GetMethod("PerformClick").Invoke(Member(f, "Exec_Button"), Nothing))
-        Assert.Equal(DialogResult.OK, dlg.ShowDialog())
-        Assert.Equal(BaseSetting.BaseChartType.Line, bs.ChartType)
-        Assert.Equal(2, bs.layeres.Length)
-        Assert.Equal("z", bs.layeres(1).propList(LayerSettingBase.Key_YCol))
+    Public Sub ChartBaseSettingDialogTakesTypeAndColumns()
+        Dim v = Viewer(Nothing)
+        Answer(Of ChartBaseSettingDialog)(Sub(f)
+                                              Member(f, "GraphTypeCombo").Text = BaseSetting.GetBaseChartTypeStr(BaseSetting.BaseChartType.Line)
+                                              Press(Member(f, "tenkaiButton"))
+                                              Application.DoEvents()
+                                              Dim grid = DirectCast(Member(f, "ColSelectGrid"), DataGridView)
+                                              Tick(grid, "X", "name")
+                                              Tick(grid, "Y", "y")
+                                              Tick(grid, "Y", "z")
+                                              Press(Member(f, "Exec_Button"))
+                                          End Sub)
+        Assert.True(v.ShowFirstDialog())
+        v.RedrawImmediate()
+        Dim layers As ChartLayerCollection = v.Blocks(0).Layers
+        Assert.Equal(2, layers.Count)
+        Assert.Equal(ChartType.Line, layers(1).ChartType)
+        Assert.Equal("name", layers(1).XCol)
+        Assert.Equal("z", layers(1).YCol)
     End Sub
 
     <Fact>
@@ -308,7 +348,7 @@ Public Class ChartLibTests
 
         ' Box summary: keys sorted, quartiles by index.
         Dim outliers As Object = Nothing
-        Dim box As DataSheet = SummaryFilter.ApplyBox(ds, "y", "name", outliers)
+        Dim box As VMStudio.ResultView.DataSheet = SummaryFilter.ApplyBox(ds, "y", "name", outliers)
         Assert.Equal(New String() {"a", "b", "c"}, box.GetOneCol("Key"))
         Assert.Equal(New Double() {3, 5, 1}, box.GetOneCol("High"))
         Assert.Equal(New Double() {2, 4, 1}, box.GetOneCol("Low"))
