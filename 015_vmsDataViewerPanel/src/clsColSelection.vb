@@ -19,7 +19,7 @@ Public Class clsColSelection
     Public Function errCheck() As Boolean
         colSelGrid.UpdateData()
         If checkedNames(colSelTable, "選択").Count = 0 Then
-            MsgBox("列選択: 出力する列を選択して下さい。", MsgBoxStyle.OkOnly, "Visual Mining Studio")
+            MsgBox("列選択: 出力する列を選択して下さい。", MsgBoxStyle.OkOnly)
             Return False
         End If
         Return True

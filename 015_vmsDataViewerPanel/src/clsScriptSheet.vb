@@ -102,7 +102,7 @@ Public Class clsScriptSheet
         File.Delete(scriptFile)
         For i As Integer = 0 To m_nOutput - 1
             If File.Exists(outPath(i)) = False Then
-                MsgBox("スクリプト実行エラーです。" & vbCrLf & ans, MsgBoxStyle.OkOnly, "Visual Mining Studio")
+                MsgBox("スクリプト実行エラーです。" & vbCrLf & ans, MsgBoxStyle.OkOnly)
                 Return Nothing
             End If
         Next

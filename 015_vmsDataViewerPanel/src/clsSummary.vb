@@ -39,7 +39,7 @@ Public Class clsSummary
             Next
         End If
         If msg <> "" Then
-            MsgBox("集計: " & msg, MsgBoxStyle.OkOnly, "Visual Mining Studio")
+            MsgBox("集計: " & msg, MsgBoxStyle.OkOnly)
             Return False
         End If
         Return True

@@ -126,7 +126,7 @@ Namespace Global.vmstudioDataViewer
             Catch ex As Exception
                 If showErrDlg Then
                     If MsgBox("データシート(" & m_dataSheetPath & ")を読み込めませんでした" & vbCrLf & ex.Message, _
-                              MsgBoxStyle.OkCancel, "Visual Mining Studio") = MsgBoxResult.Cancel Then
+                              MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
                         showErrDlg = False
                     End If
                 End If
