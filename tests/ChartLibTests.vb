@@ -333,6 +333,40 @@ Public Class ChartLibTests
     End Sub
 
     <Fact>
+    Public Sub LayerDialogApplyWritesAndReopensOnTheSamePage()
+        Dim v = Viewer(Setting(BaseSetting.BaseChartType.Bar, "name", "y"))
+        v.ActiveObject = v.Blocks(0).Layers(0)
+        Member(v, "SetViewerMenu")
+        Dim seen As New List(Of Parameter)
+        Dim chosen As String = "", reopened As String = ""
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim f = Application.OpenForms.OfType(Of Parameter).FirstOrDefault(Function(x) x.Visible And Not seen.Contains(x))
+                                   If f Is Nothing Then Return
+                                   seen.Add(f)
+                                   Dim tabs = DirectCast(Member(DirectCast(Member(f, "ParamPanel"), Panel).Controls(0), "m_tabControl"), TabControl)
+                                   Dim page = tabs.TabPages.Cast(Of TabPage).First(Function(p) p.Controls.OfType(Of BarPropertyPage).Any)
+                                   Dim track = DirectCast(Member(page.Controls.OfType(Of BarPropertyPage).First, "barWidthPercentTrack"), TrackBar)
+                                   If seen.Count = 1 Then
+                                       tabs.SelectedTab = page
+                                       track.Value = 55
+                                       chosen = tabs.SelectedIndex & ",55"
+                                       Press(Member(f, "RetryButton"))
+                                   Else
+                                       timer.Dispose()
+                                       reopened = tabs.SelectedIndex & "," & track.Value
+                                       f.DialogResult = DialogResult.Cancel
+                                   End If
+                               End Sub
+        timer.Start()
+        v.ViewerMenu.MenuItems(0).PerformClick()
+        timer.Dispose()
+        Assert.Equal(2, seen.Count)
+        Assert.Equal(chosen, reopened)
+        Assert.Equal(55, v.Blocks(0).Layers(0).PropertyBag.Hash(BarSetting.Key_BarWidth))
+    End Sub
+
+    <Fact>
     Public Sub DataToolsBuildTheirBlocks()
         Dim ds As DataSheet = Sheet()
         Dim v = Viewer(Nothing)

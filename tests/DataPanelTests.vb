@@ -275,9 +275,16 @@ Public Class DataPanelTests
         Assert.Contains("pat1={""x"",""z""};" & vbLf & "result=sel( belong(table(""kind""),pat1) and table(""price"")>=2,table);", script)
         click(form, "Button2")
         Assert.Equal("C,D", column(panel.search_by_name("sales.行選択"), "name"))
+    End Sub
+
+    <Fact>
+    Public Sub RunUpdate_ReplacesTheResultRowsAndKeepsItsInput()
+        Dim form As frm操作指定 = runRowSelection()
+        addSales("other")
+        CType(member(form, "m_rowSelection"), clsRowSelection).topLevelTable.Rows(1)("対象") = "5"
         click(form, "Button3")
-        Assert.Equal(2, panel.m_viewerInfoSet.Count)
-        Assert.Equal("C,D", column(panel.search_by_name("sales.行選択"), "name"))
+        Assert.Equal({"sales", "other", "sales.行選択"}, panel.GetViewerInfoSet().Cast(Of clsViewerInfo)().Select(Function(v) v.sheetName))
+        Assert.Equal("D", column(panel.search_by_name("sales.行選択"), "name"))
     End Sub
 
     <Fact>

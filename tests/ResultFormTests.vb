@@ -17,7 +17,7 @@ Public Class ResultFormTests
         File.WriteAllText(Path.Combine(dir, "scrn.txt"), screenDef, sjis)
         File.WriteAllText(Path.Combine(dir, "plot.ini"), "function=グラフ表示" & vbLf & _
             String.Join(vbLf, {"ChartType=Line", "XCol=x", "YCol=y", "XAxis=PrimaryX", "YAxis=PrimaryY", "GroupLeader=True"}.Select( _
-                Function(kv) "Chart().Blocks(0).Block().Layers.Layer().Properties(0)(" & kv.Replace("=", ")="))) & vbLf, sjis)
+                Function(kv) "Chart().Blocks.Block().Layers.Layer().Properties(" & kv.Replace("=", ")="))) & vbLf, sjis)
         Dim f As New frmResultForm
         f.Init(Path.Combine(dir, "sys.txt"), Path.Combine(dir, "my.txt"), Path.Combine(dir, "scrn.txt"))
         f.ReadFile(Path.Combine(dir, "sheet.csv"), "d1", "II")
@@ -69,6 +69,8 @@ Public Class ResultFormTests
         Assert.True(f.Timer1.Enabled And f.Timer1.Interval = 10000)
         Dim c As ChartViewer = Plot(f, "g1")(0)
         Assert.Equal(1, c.Blocks(0).Layers.Count)
+        Dim layer As ChartLayer = c.Blocks(0).Layers(0)
+        Assert.Equal("Line,x,y", layer.ChartType.ToString() & "," & layer.XCol & "," & layer.YCol)
         f.TimerTick()
         Assert.True(c.TimerTick)
         f.Close()
@@ -76,6 +78,7 @@ Public Class ResultFormTests
         Assert.Contains("vmsViewerNo=new_viewer(""結果A"",table.d1,""d1"",1);", info)
         Assert.Contains("plot(""d1"", vmsViewerNo, ""g1"", 2);", info)
         Assert.Contains("ChartDevNum=3", info)
+        Assert.Contains("Chart().Blocks.Block().Layers.Layer().Properties(ChartType)=Line" & vbCrLf, info)
         Assert.True(File.Exists(Path.Combine(dir, "my.graphResult1.bmp")))
     End Sub
 
@@ -90,6 +93,16 @@ Public Class ResultFormTests
         Assert.Equal("d1", f.GetResultViewer().GetPanel().myOperationForm.Text)
         f.GetResultViewer().GetPanel().myOperationForm.Close()
         f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SheetMenuAlwaysOnTopSetsTheFormAndItsInfo()
+        Dim f As frmResultForm = Open("常に最前面に表示=No" & vbLf)
+        f.TopMost = False ' as Timer1 leaves it
+        f.GetResultViewer().GetPanel().search_by_name("d1").ContextMenu1.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "常に手前に表示").PerformClick()
+        Assert.True(f.TopMost)
+        f.Close()
+        Assert.Contains("常に最前面に表示=Yes", File.ReadAllText(Path.Combine(dir, "my.txt")))
     End Sub
 
     <Fact>

@@ -21,8 +21,8 @@ Public Class ViewerTests
         Write("more.csv", "name,kind,price,qty", "E,x,3,7")
         Write("sys.txt", "==systemCmd==", AppDomain.CurrentDomain.BaseDirectory, "==systemTemp==", dir, "==systemUserRoot==", dir)
         Write("scrn.txt", "Screen Title=売上", "データ操作を行う=Yes")
-        Write("plot.ini", "function=グラフ表示", "Chart().Blocks(0).Block().Layers.Layer().Properties(0)(ChartType)=Line",
-              "Chart().Blocks(0).Block().Layers.Layer().Properties(0)(XCol)=price", "Chart().Blocks(0).Block().Layers.Layer().Properties(0)(YCol)=qty")
+        Write("plot.ini", "function=グラフ表示", "Chart().Blocks.Block().Layers.Layer().Properties(ChartType)=Line",
+              "Chart().Blocks.Block().Layers.Layer().Properties(XCol)=price", "Chart().Blocks.Block().Layers.Layer().Properties(YCol)=qty")
         v.monitor = New frmMonitor
         v.monitor.m_ctlMsgMod = v
         v.monitor.Size = New Size(1, 1)
@@ -103,13 +103,18 @@ Public Class ViewerTests
         Assert.Equal("Serif,12,Bold", name & "," & size & "," & style)
     End Sub
 
-    <Fact>
-    Public Sub AddByScriptRunsDataHandlingInfoFile()
-        Dim f As frmResultForm = Loaded()
+    ' A data-handling info file that makes sales.cheap from sales.
+    Private Sub AddByScript()
         Write("handling.info", "sys_proc(1,table.sales,?result.sales.cheap);", "##======== Parameter for Process Icon ========",
               "function=データ操作.Script", "key=1", "##======== Script ========", "result=sel( table(""price"")<3,table);",
               "データ操作GUI定義=", "$$$start", "行選択", "入力シート名=sales", "出力シート名=sales.cheap", "$$$end", "必要な列名=", "$$$start", "$$$end")
         Send("add_by_script", P("handling.info"))
+    End Sub
+
+    <Fact>
+    Public Sub AddByScriptRunsDataHandlingInfoFile()
+        Dim f As frmResultForm = Loaded()
+        AddByScript()
         Assert.Equal("A,B", String.Join(",", Sheet(f, "sales.cheap").body.GetOneColQuick("name").Cast(Of Object)()))
     End Sub
 
@@ -145,6 +150,11 @@ Public Class ViewerTests
         Dim name As String = "", size As String = "", style As String = ""
         Sheet(f, "sales").body.getPropValue(name, size, style)
         Assert.Equal("Serif,14,Italic", name & "," & size & "," & style)
+        ' The cells draw in it, on rows that hold it (Mono draws no text that its row can't hold).
+        Dim row As DataGridViewRow = Sheet(f, "sales").body.Controls.OfType(Of DataGridView)().Single().Rows(0)
+        Dim cellFont As Font = row.Cells(0).InheritedStyle.Font
+        Assert.Equal("14,Italic", cellFont.Size & "," & cellFont.Style.ToString())
+        Assert.True(row.Height > cellFont.Height)
     End Sub
 
     <Fact>
@@ -156,11 +166,16 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
-    Public Sub CloseClosesSheetButNeverTheLast()
+    Public Sub CloseClosesSheetAndItsTabButNotItsSourceNorTheLast()
         Dim f As frmResultForm = Loaded()
         Send("add", P("more.csv"), "more", "SSDI", "Serif", "12", "Bold")
+        AddByScript()
+        Send("close", "sales.cheap")
+        Assert.NotNull(Sheet(f, "sales"))
         Send("close", "more")
         Assert.Null(Sheet(f, "more"))
+        Dim tabs As TabControl = f.GetResultViewer().GetPanel().Controls.OfType(Of vmsDataViewerPanel.ViewerByTabs.ctlViewerByTabs)().Single().Controls.OfType(Of TabControl)().Single()
+        Assert.Equal({"sales"}, tabs.TabPages.Cast(Of TabPage)().Select(Function(t) t.Text))
         Send("close", "sales")
         Assert.NotNull(Sheet(f, "sales"))
     End Sub
@@ -170,6 +185,8 @@ Public Class ViewerTests
         Dim f As frmResultForm = Loaded()
         Send("add_plot", "sales", "g1", P("plot.ini"))
         Assert.Equal({"g1"}, Charts(f))
+        Dim layer As ResultView.ChartLayer = f.GetResultViewer().GetChartSet().GetChartList()(0).Blocks(0).Layers(0)
+        Assert.Equal("Line,price,qty", layer.ChartType.ToString() & "," & layer.XCol & "," & layer.YCol)
         ' The form starts sheet-only (the sheet splitter locked); a chart unlocks it.
         Assert.True(f.GetResultViewer().GetPanel().Parent.Controls.OfType(Of Splitter)().Single().Enabled)
     End Sub

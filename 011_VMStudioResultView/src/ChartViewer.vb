@@ -1952,7 +1952,7 @@ Do_ApplySingle:
 
 
     ''' <summary>
-    ''' Yes applies the change and reopens the dialog, reading the active layer again on each
+    ''' Retry (適用) applies the change and reopens the dialog, reading the active layer again on each
     ''' pass. OK applies and closes; anything else closes.
     ''' </summary>
     Sub ShowLayerDialog()
@@ -1969,7 +1969,7 @@ Do_ApplySingle:
                 Redraw()
                 _isChanged = True
                 Exit While
-            ElseIf result = DialogResult.Yes Then
+            ElseIf result = DialogResult.Retry Then
                 RedrawImmediate()
                 _isChanged = True
             Else

@@ -587,6 +587,14 @@ Public Class ResultViewer
         End If
     End Sub
 
+    ' The panel hands on its 常に手前に表示 here (clsDataViewerPanel.showFrontScrn). Init has already
+    ' taken the screen definition's setting, so the form still opens on top for Timer1's span.
+    Public Sub showFrontScrn(ByVal disp As Boolean)
+        If disp = m_dispFrontScrn Then Return
+        m_dispFrontScrn = disp
+        m_frmResult.TopMost = m_dispFrontScrn
+    End Sub
+
     Private Sub m_toolbar_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles m_toolbar.ButtonClick
         Dim iconInfo As ChartToolBar.CustomIcon
 

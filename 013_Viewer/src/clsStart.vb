@@ -318,6 +318,7 @@ Public Class clsStart
             Exit Sub
         End If
         m_panel.closeOneSheet(sheetName)
+        m_panel.dispMe(Nothing)
     End Sub
 
     'title is called from script

@@ -120,12 +120,12 @@ Public Class clsScriptSheet
             Else
                 panel.update_one_sheet(outPath(i), m_outputName(i), "")
             End If
+            If first Is Nothing Then first = vInfo
             vInfo.isMadeByScript = 2
-            vInfo.m_firstVInfo = inputVInfo(0)
+            vInfo.m_firstVInfo = first
             vInfo.m_inputVInfo = inputVInfo
             panel.loadViewer(vInfo.sheetName)
             m_outputDataSheet(i) = vInfo.body
-            If first Is Nothing Then first = vInfo
         Next
         panel.dispMe(first)
         Return first

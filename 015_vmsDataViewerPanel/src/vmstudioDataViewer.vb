@@ -392,6 +392,13 @@ Namespace Global.vmstudioDataViewer
             Catch
             End Try
             grid.Font = New Font(name, size, style)
+            ' Mono's grid draws the cells with DefaultCellStyle.Font, and no text that its row can't
+            ' hold; rows keep the default 22 pixels' room over the font's height (13 by default).
+            grid.DefaultCellStyle.Font = grid.Font
+            grid.RowTemplate.Height = grid.Font.Height + 9
+            For Each row As DataGridViewRow In grid.Rows
+                row.Height = grid.RowTemplate.Height
+            Next
         End Sub
 
         Public Sub getPropValue(ByRef fontName As String, ByRef fontSize As String, ByRef fontStyle As String)

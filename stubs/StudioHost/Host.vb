@@ -142,7 +142,13 @@ Public Class Host
     End Sub
 
     Public Function runScript(scriptFile As String) As Boolean
-        Scripts.Add(File.ReadAllText(scriptFile))
+        ' 014 writes its script in Shift-JIS, the others in the default encoding (UTF-8 here).
+        Dim bytes As Byte() = File.ReadAllBytes(scriptFile)
+        Try
+            Scripts.Add(New System.Text.UTF8Encoding(False, True).GetString(bytes))
+        Catch ex As System.Text.DecoderFallbackException
+            Scripts.Add(System.Text.Encoding.GetEncoding("shift-jis").GetString(bytes))
+        End Try
         Say("host: runScript " & scriptFile & vbLf & Scripts.Last)
         Return True
     End Function
