@@ -143,12 +143,9 @@ Public Class Host
 
     Public Function runScript(scriptFile As String) As Boolean
         ' 014 writes its script in Shift-JIS, the others in the default encoding (UTF-8 here).
-        Dim bytes As Byte() = File.ReadAllBytes(scriptFile)
-        Try
-            Scripts.Add(New System.Text.UTF8Encoding(False, True).GetString(bytes))
-        Catch ex As System.Text.DecoderFallbackException
-            Scripts.Add(System.Text.Encoding.GetEncoding("shift-jis").GetString(bytes))
-        End Try
+        Dim text As String = File.ReadAllText(scriptFile)
+        If text.Contains(ChrW(&HFFFD)) Then text = File.ReadAllText(scriptFile, System.Text.Encoding.GetEncoding("shift-jis"))
+        Scripts.Add(text)
         Say("host: runScript " & scriptFile & vbLf & Scripts.Last)
         Return True
     End Function
