@@ -201,6 +201,7 @@ Public Class frmMain
                 ' file.
                 ReDim Preserve m_actual_types(r)
                 m_actual_types(r) = tblcoltypes(r)
+                ReDim Preserve m_coltype(r)
                 If tblcoltypes(r) = 1 Then
                     skey += 1
                     .Rows(index).Cells(1).Value = "文字列値"
@@ -389,13 +390,12 @@ Public Class frmMain
     End Sub
 
     Private Sub FrmGridView_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles FrmGridView.CellClick
-        Dim n As Integer = FrmGridView.SelectedCells.Count
-        ' MultiSelect is off, so the first selected cell is the clicked one.
-        Dim row_index As Integer = FrmGridView.SelectedCells(0).RowIndex
-        Dim col_index As Integer = FrmGridView.SelectedCells(0).ColumnIndex
+        ' The event arguments give the clicked cell. Header cells have a negative index.
+        Dim row_index As Integer = e.RowIndex
+        Dim col_index As Integer = e.ColumnIndex
 
         ' Columns 0 and 1 show the name and type and carry no role.
-        If col_index < 2 Then
+        If col_index < 2 Or row_index < 0 Then
             Exit Sub
         End If
 
