@@ -148,6 +148,7 @@ Public Class frmBigDataFileSelect
             m_vmsObj.writeInfoMsg("入力フォルダ" + iNodes.ToString, str)
         Next
 
+        makeInfoInput = True
     End Function
     Public Function OKPushed() As Boolean
         OKPushed = m_OKPushed
