@@ -37,6 +37,7 @@ Public Class clsCallBack
 
     Public Function set_callback(ByRef vmsObj As Object) As Boolean
         set_callback = False
+        m_vmsObj = vmsObj
 
         If Not detect_predictor() Then Exit Function
 
@@ -134,9 +135,10 @@ Exit_detect_predictor:
 
         End If
 
-		' Restoring both host fields lets later reads of this node's own ifo file work as before.
+		' Restoring both host fields and reloading this node's own ifo file lets later reads of it work as before.
 		m_vmsObj.m_ifoFile = m_ifoFile
 		m_vmsObj.infoReader = infoReader
+		m_vmsObj.infoReader.read_info_file(m_vmsObj.m_ifoFile)
 	End Function
 
     Private Function makeInfo() As Boolean
