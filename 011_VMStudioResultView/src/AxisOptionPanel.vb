@@ -411,8 +411,10 @@ Public Class AxisOptionPanel
             Me._axis.AutoMax = Me.CheckAxisMaxAuto.Checked
             Me._axis.AutoMin = Me.CheckAxisMinAuto.Checked
             'textMin 最小値と最大値の設定
-            Dim min As Single = Convert.ToSingle(Me.TextMinValue.Text)
-            Dim max As Single = Convert.ToSingle(Me.TextMaxValue.Text)
+            Dim min As Single
+            If Not Single.TryParse(Me.TextMinValue.Text, min) Then min = .Min
+            Dim max As Single
+            If Not Single.TryParse(Me.TextMaxValue.Text, max) Then max = .Max
             If .Type = ChartAxisType.Dimension AndAlso .Labels IsNot Nothing Then
                 ' For a Dimension axis, min and max are label indexes clamped to
                 ' 0..Labels.Length-1. With 5 labels, min -1 becomes 0, min 5 becomes 0, and
