@@ -768,7 +768,7 @@ Public Class BaseSetting
         ElseIf ct = BaseChartType.Multi Then
             str = base_chart_type_multi
         ElseIf ct = BaseChartType.Surface Then
-            str = ""
+            str = base_chart_type_surface
         End If
 
         Return str
@@ -782,6 +782,8 @@ Public Class BaseSetting
         Dim ret As AdmitChartTypeEnum
         If ct = BaseChartType.Area Then
             ret = AdmitChartTypeEnum.Admit2DCharts
+        ElseIf ct = BaseChartType.Area3D Then
+            ret = AdmitChartTypeEnum.Admit3DCharts
         ElseIf ct = BaseChartType.Bar Then
             ret = AdmitChartTypeEnum.Admit2DCharts
         ElseIf ct = BaseChartType.Bar3D Then
