@@ -128,7 +128,7 @@ Public Class ChartAxisCollection
 
     Public Sub SetChartStyleToAxis(ByVal chartStyle As PredefinedChartStyle)
         Dim i As Integer
-        For i = 0 To m_list.Count - 1
+        For i = 0 To NumAxis - 1
             If m_list.ContainsKey(i) Then
                 m_list(i).ChartStyle = chartStyle
             End If
