@@ -9,6 +9,7 @@ Public Class BoxSeries
 Inherits StockSeries
 
     Private _masterDS As Object
+    Private _higeDS As Object
     Private _higeSeries As Nevron.NChart.NShapeSeries
 
     Public Overrides Sub Dispose()
@@ -48,7 +49,9 @@ Inherits StockSeries
         ' The summary is built only on the first call. Later calls reuse it whatever ds is passed.
         If IsNothing(_masterDS) Then
             _masterDS = SummaryFilter.ApplyBox(ds, YCol, XCol, higeDS)
+            _higeDS = higeDS
         End If
+        higeDS = _higeDS
         If IsNothing(_masterDS) Then
             Return False
         End If
