@@ -353,6 +353,8 @@ Inherits XYScatterSeries
                 For i = 0 To nRow - 1
                     _dataColors(i) = _colorGen.GetDataColor(oneCol(i))
                 Next
+            Else
+                _useColorCol = False
             End If
         End With
     End Function
