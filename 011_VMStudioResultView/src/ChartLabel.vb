@@ -98,6 +98,7 @@ Imports System.Drawing
         End Get
         Set(ByVal Value As SimpleFont)
             _font = Value
+            _changed = True
         End Set
     End Property
     Protected _font As SimpleFont
