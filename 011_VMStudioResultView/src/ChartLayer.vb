@@ -373,9 +373,10 @@ Public Class ChartLayer
 
         End Try
 
-        ' The kept script is used only once. A later region selection merges only with what
-        ' the sheet holds after PreserveSelectInfo is called again.
+        ' The kept rows and script are used only once. A later region selection merges only
+        ' with what the sheet holds after PreserveSelectInfo is called again.
         _prevSelectScript = ""
+        _prevSelects = New Nevron.NChart.NDataSeriesSubset
 
     End Sub
 
@@ -906,7 +907,7 @@ Public Class ChartLayer
         Dim param As New Parameter
         Dim layer As BLayer = Nothing
 
-        ExportProperty(_series)
+        If Not IsNothing(_series) Then ExportProperty(_series)
         layer = New BLayer
         With layer
             .propList = _propList.Hash
