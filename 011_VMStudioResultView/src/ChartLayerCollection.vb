@@ -93,11 +93,16 @@ Public Class ChartLayerCollection
             ' The old layer at this index is disposed before it is replaced.
             _changed = True
             If index < _layers.Count Then
-                _layers(index).Dispose()
+                Dim oldLayer As ChartLayer = CType(_layers(index), ChartLayer)
+                oldLayer.Dispose()
                 _layers(index) = Value
+                If oldLayer Is _activeLayer Then
+                    _activeLayer = Value
+                End If
+                AddHandler Value.Activate, AddressOf ChartLayer_Activate
+                AddHandler Value.RequestRedraw, AddressOf ChartLayer_RequestRedraw
+                SetLayerParameter(Value)
             End If
-            AddHandler Value.Activate, AddressOf ChartLayer_Activate
-            SetLayerParameter(Value)
         End Set
     End Property
 
@@ -496,7 +501,7 @@ Public Class ChartLayerCollection
 
         ' Index 0 always counts as a group leader, so the flag is set on the first layer here
         ' as a side effect. A layer not in the collection gets -1.
-        If nIndex = 0 And Not Me.Item(nIndex).GroupLeader Then
+        If nIndex = 0 AndAlso Not Me.Item(nIndex).GroupLeader Then
             Me.Item(nIndex).GroupLeader = True
         End If
 
