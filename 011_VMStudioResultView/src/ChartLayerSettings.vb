@@ -252,6 +252,8 @@ Public Class LayerSetting
 
         End With
 
+        Return True
+
     End Function
 
     ''' <summary>
@@ -772,6 +774,8 @@ Public Class HistSetting
             End If
 
         End With
+
+        Return True
 
     End Function
 
