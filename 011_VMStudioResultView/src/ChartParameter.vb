@@ -253,7 +253,7 @@ Public Class ChartParameter
 			If IsNothing(Me._view) Then
 				Return Me._XDepth
 			Else
-				Me._XDepth = Me._view.XDepth
+				Me._XDepth = CType(Me._view.XDepth / Me._AspectRatio, Single)
 				Return Me._view.XDepth
 			End If
 		End Get
@@ -275,7 +275,7 @@ Public Class ChartParameter
 			If IsNothing(Me._view) Then
 				Return Me._YDepth
 			Else
-				Me._YDepth = Me._view.YDepth
+				Me._YDepth = CType(Me._view.YDepth * Me._AspectRatio, Single)
 				Return Me._view.YDepth
 			End If
 		End Get
@@ -526,8 +526,8 @@ Public Class ChartParameter
 			Me._changed = False
 
 			Me._chart.PredefinedChartStyle = DirectCast(EnumUtil.EnumConvert(Me._chartStyle, GetType(Nevron.NChart.PredefinedChartStyle)), Nevron.NChart.PredefinedChartStyle)
-			Me._chart.Width = Me._width
-			Me._chart.Height = Me._height
+			Me._chart.Width = CType(Me._width * Me.ConditionalAspectRatio, Single)
+			Me._chart.Height = CType(Me._height / Me.ConditionalAspectRatio, Single)
 			Me._chart.Depth = Me._depth
 			Me._chart.Margins = New System.Drawing.RectangleF(Me._Location, New System.Drawing.SizeF(100, 100))
 
