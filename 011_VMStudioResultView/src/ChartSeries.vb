@@ -317,6 +317,7 @@ Public Class BarSeries
             Case MultiBarMode.StackedPercent
                 yAxis.SetMinMaxRange(0, 1, True, False, True)
         End Select
+        Return True
 
     End Function
 
@@ -515,6 +516,7 @@ Public Class AreaSeries
             Case MultiAreaMode.StackedPercent
                 yAxis.SetMinMaxRange(0, 1, True, False, True)
         End Select
+        Return True
     End Function
 
 End Class
