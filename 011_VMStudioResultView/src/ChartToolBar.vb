@@ -308,10 +308,10 @@ Partial Public Class ChartToolBar
 
 		index = Me.Buttons.IndexOf(e.Button)
 		If 0 <= index And index < Me.Buttons.Count And Not IsNothing(Me._viewer) Then
-			' Here the clicked button may be NormalCursor, pushed just above.
-			If e.Button.Pushed Then
+			' Here the pushed button may be NormalCursor, pushed just above.
+			If Not IsNothing(Me._btnPushed) AndAlso Me._btnPushed.Pushed Then
 				' マウスカーソルに依存するコマンドの読み替え
-				Select Case e.Button.ImageIndex
+				Select Case Me._btnPushed.ImageIndex
 					Case CustomIcon.DataSelect
 						Me._viewer.MouseMode = ChartMouseMode.DataSelect
 					Case CustomIcon.MoveView
@@ -382,6 +382,7 @@ Partial Public Class ChartToolBar
 		If Not IsNothing(toolBt) Then
 			toolBt.Pushed = True
 		End If
+		Me._btnPushed = toolBt
 	End Sub
 
 	Private Structure MouseModeSet
