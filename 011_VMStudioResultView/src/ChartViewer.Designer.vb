@@ -3,6 +3,7 @@ Partial Class ChartViewer
 
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
 
+        If disposing AndAlso Not IsNothing(_MainChartControl) Then
         '他のツールバーがターゲットになっている可能性があるため
         If Not IsNothing(_toolbar) Then
             _toolbar.TargetViewer = Nothing
@@ -58,6 +59,7 @@ Partial Class ChartViewer
 
         'チャートの親コントロールの参照を解消
         Me.Parent = Nothing
+        End If
 
         If disposing Then
             If Not (components Is Nothing) Then
