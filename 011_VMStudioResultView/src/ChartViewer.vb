@@ -25,7 +25,7 @@ Public Class ChartViewer
     'スキャッタープロット用のタイマー
     Private WithEvents TimerScatter As System.Windows.Forms.Timer
     'スキャッタープロットのチック時間
-    Private Shared PrevScatterTickTime As DateTime = DateTime.Now
+    Private PrevScatterTickTime As DateTime = DateTime.Now
 
     Public Event BeforePopupMenu As System.EventHandler
 
@@ -1400,7 +1400,7 @@ REGION_CONTEXT:
             Else
                 ' Adding is disabled while the active layer is exclusive. While a block draw
                 ' tool is set, the add item is left out.
-                MenuItemAddObj.Enabled = Not Blocks.ActiveBlock.Layers.ActiveLayer.IsExclusive
+                MenuItemAddObj.Enabled = IsNothing(Blocks.ActiveBlock.Layers.ActiveLayer) OrElse Not Blocks.ActiveBlock.Layers.ActiveLayer.IsExclusive
                 If Not isDrawing Then
                     .Add(MenuItemAddObj)
                 End If
@@ -2618,13 +2618,12 @@ NEXT_BLOCK:
     ''時間になったら書くための変数
     Const timeDuration As Integer = 10
     ''' <summary>
-    ''' The last-tick time is Shared, so every viewer uses one timestamp. With Interval 100, a
-    ''' Milliseconds part of 85 gives 95 and the tick is skipped, while 92 gives 102 and it
-    ''' runs.
+    ''' Each viewer keeps its own last-tick time. With Interval 100, an elapsed time of 85 ms
+    ''' gives 95 and the tick is skipped, while 92 ms gives 102 and it runs.
     ''' </summary>
     Private Sub TimerScatter_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerScatter.Tick
         If Not IsNothing(PrevScatterTickTime) Then
-            Dim durms As Integer = DateTime.Now.Subtract(PrevScatterTickTime).Milliseconds
+            Dim durms As Double = DateTime.Now.Subtract(PrevScatterTickTime).TotalMilliseconds
             durms += timeDuration
             If durms < Me.TimerScatter.Interval Then
                 Exit Sub
