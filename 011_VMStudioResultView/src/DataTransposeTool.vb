@@ -166,6 +166,7 @@ Public Class DataTransposeTool
             newLayer.DataSheet = ds
             i0 = i0 + 1
         Next
+        Return True
     End Function
 
     Public Overrides Function Redraw(ByVal ds As Object, ByVal block As ChartBlock) As Boolean
@@ -174,16 +175,16 @@ Public Class DataTransposeTool
             ' list changes again.
             _changed = False
             If Not FormatCheck(ds) Then
-                _layers.Clear()
+                If _layers IsNot Nothing Then _layers.Clear()
                 Return False
             End If
             _masterDS = Transpose(ds)
             If IsNothing(_masterDS) Then
-                _layers.Clear()
+                If _layers IsNot Nothing Then _layers.Clear()
                 Return False
             End If
-            If CreateLayers(_masterDS, block) Then
-                _layers.Clear()
+            If Not CreateLayers(_masterDS, block) Then
+                If _layers IsNot Nothing Then _layers.Clear()
                 Return False
             End If
             ' Updated only after the earlier checks pass. ApplySelect below uses them on every
@@ -193,9 +194,9 @@ Public Class DataTransposeTool
 
             RegLayers(_layers)
         End If
-        ' Runs on every Redraw, changed or not, to bring the chart in line with the current
-        ' row selection.
-        ApplySelect(_parentDS, _layers)
+        ' Runs on every Redraw once layers exist, changed or not, to bring the chart in line
+        ' with the current row selection.
+        If _layers IsNot Nothing Then ApplySelect(_parentDS, _layers)
 
         Return True
     End Function
