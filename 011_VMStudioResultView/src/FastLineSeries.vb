@@ -200,7 +200,7 @@ Public Class FastLineSeries
     '1列ごとタイプで値をセット
     Public Overrides Function SetData(ByVal ds As Object, ByVal XCol As String, ByVal YCol As String, ByVal ZCol As String, ByVal VCol As String, ByVal WCol As String, ByVal UCol As String, ByVal xAxis As ChartAxis, ByVal yAxis As ChartAxis, ByVal zAXis As ChartAxis) As Boolean
 
-        MyBase.SetData(ds, XCol, YCol, ZCol, VCol, WCol, UCol, xAxis, yAxis, zAXis)
+        Dim result As Boolean = MyBase.SetData(ds, XCol, YCol, ZCol, VCol, WCol, UCol, xAxis, yAxis, zAXis)
         Dim line As NLineSeries = CType(Me._series, NLineSeries)
 
         'ラベルはココで設定
@@ -236,6 +236,7 @@ Public Class FastLineSeries
                 yAxis.SetMinMaxRange(0, 1, True, False, True)
         End Select
 
+        Return result
     End Function
 
 
