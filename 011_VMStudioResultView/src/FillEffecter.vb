@@ -30,9 +30,10 @@ Public Class FillEffecter
 
         If et = EffectType.Metallic Then
             Dim filter As New NFilter
-            m_fillEffect.ImageFiltersCollection.Add(Nothing)
+            m_fillEffect.ImageFiltersCollection.Add(filter)
         End If
 
+        Return m_fillEffect
     End Function
 
     Public Enum EffectType
