@@ -230,6 +230,7 @@ Public Class FloatBarSeries
         ' Start and end values both widen the y range, so whole bars stay visible.
         yAxis.SetMinMaxVal(DS2, False)
 
+        bar.EndValues.Clear()
         DS2 = DSUtil.GetOneCol(ds, ZCol)
         bar.EndValues.FillFromEnumerable(DS2)
         yAxis.SetMinMaxVal(DS2, False)
