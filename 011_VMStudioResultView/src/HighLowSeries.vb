@@ -158,7 +158,7 @@ Public Class HighLowSeries
             x = StringUtil.ReadMultiCol(ds, ZCol)
             ' The type of the first element decides the x mode. Strings become category labels
             ' placed at row positions. Any other type is used as numeric x values.
-            If x(0).GetType.Name = "String" Then
+            If x.Length > 0 AndAlso x(0).GetType.Name = "String" Then
                 xAxis.Type = ChartAxisType.Dimension
                 xAxis.Labels = x
                 xAxis.SetMinMaxRange(0, x.Length - 1, False, True, True)
@@ -189,15 +189,15 @@ Public Class HighLowSeries
         End If
 
         ' ラベルを設定する
+        highLow.Labels.Clear()
         If VCol <> "" Then
-            highLow.Labels.Clear()
             DataLabelVisible = True
             DataLabelFormat = ResultView.DataLabelFormat.Label
             x = StringUtil.ReadMultiCol(ds, VCol)
             highLow.Labels.FillFromEnumerable(x)
         End If
 
-        Return (False)
+        Return (True)
     End Function
 
     Public Overrides Function GetDetailedChartType() As BaseSetting.BaseChartType
