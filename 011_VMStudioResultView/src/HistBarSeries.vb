@@ -18,13 +18,13 @@ Public Class HistBarSeries
     ''' Settings are held as strings. Under Option Strict Off each getter converts back to the
     ''' property's own type.
     ''' </summary>
-    Private _HistgramType As String
-    Private _HistBlockNum As String
-    Private _HistInterval As String
-    Private _HistBlockAdjust As String
-    Private _HistMin As String
-    Private _HistMax As String
-    Private _HistAutoMinMax As String
+    Private _HistgramType As String = HistType.UseBlockNum
+    Private _HistBlockNum As String = 5
+    Private _HistInterval As String = 10.0
+    Private _HistBlockAdjust As String = False
+    Private _HistMin As String = 0.0
+    Private _HistMax As String = 100.0
+    Private _HistAutoMinMax As String = True
 
     <DefaultValue(GetType(HistType), "UseBlockNum")> Public Property HistgramType() As HistType
         Get
