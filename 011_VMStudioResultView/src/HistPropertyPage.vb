@@ -65,6 +65,7 @@ Public Class HistPropertyPage
         m_histSetting.histAutoMinMax = Me.histMinMaxAutoCheck.Checked
         m_histSetting.histMin = CDbl(Me.histMinText.Text)
         m_histSetting.histMax = CDbl(Me.histMaxText.Text)
+        Return True
     End Function
 
     Private Sub useBlockRadio_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles useBlockRadio.CheckedChanged
