@@ -192,7 +192,7 @@ Public Class LineSeries
                                        ByVal yAxis As ChartAxis, ByVal zAXis As ChartAxis) As Boolean
 
 
-        MyBase.SetData(ds, XCol, YCol, ZCol, VCol, WCol, UCol, xAxis, yAxis, zAXis)
+        Dim result As Boolean = MyBase.SetData(ds, XCol, YCol, ZCol, VCol, WCol, UCol, xAxis, yAxis, zAXis)
         Dim ns As Nevron.NChart.NLineSeries = _series
 
         ' X labels are copied from the axis only for a category (Dimension) axis. A numeric
@@ -227,6 +227,7 @@ Public Class LineSeries
             Case MultiLineMode.StackedPercent
                 yAxis.SetMinMaxRange(0, 1, True, False, True)
         End Select
+        Return result
     End Function
 
     Public Overloads Overrides Function GetDetailedChartType() As BaseSetting.BaseChartType
