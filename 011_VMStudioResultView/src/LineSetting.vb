@@ -125,6 +125,8 @@ Public Class LineSetting
 			'複数線の表示形式
 			.Item(Key_MultiLineMode) = m_multiLineMode
 		End With
+
+		Return True
 	End Function
 
 	''' <summary>
