@@ -208,8 +208,10 @@ Public Class OptionDialog
             End With
 
             .ChartStyle = GetDrawDirection()
-            Dim c As ComboItem = CType(lightPosCombo.SelectedItem, ComboItem)
-            .LightScheme = CType(c.value, Nevron.GraphicsCore.LightScheme)
+            If lightPosCombo.SelectedIndex >= 0 Then
+                Dim c As ComboItem = CType(lightPosCombo.SelectedItem, ComboItem)
+                .LightScheme = CType(c.value, Nevron.GraphicsCore.LightScheme)
+            End If
         End With
     End Sub
 
@@ -227,6 +229,11 @@ Public Class OptionDialog
 
         '各軸に対する操作・設定
         Dim count As Integer = 0, i As Object, axis_count As Integer = _block.Axes.Count()
+        If Not IsNothing(_axisPages) Then
+            For Each oldPage As AxisOptionPanel In _axisPages
+                If oldPage IsNot _activeAxisPage Then oldPage.Dispose()
+            Next
+        End If
         ' With no axes this gives empty arrays, the loops add nothing, count stays 0 and no node
         ' is selected.
         ReDim _axisId(axis_count - 1) '初期化
@@ -279,6 +286,7 @@ Public Class OptionDialog
         If Not (IsNothing(_activeAxisPage)) Then '新しく選択した軸が表示中の軸以外であれば
             axisTab = _activeAxisPage.SelectedTabIndex
             PageAxis.Controls.Remove(_activeAxisPage) '表示中の軸設定パネルを削除
+            If IsNothing(_axisPages) OrElse Array.IndexOf(_axisPages, _activeAxisPage) < 0 Then _activeAxisPage.Dispose()
             _activeAxisPage = Nothing '削除したので参照を削除
         End If
 
