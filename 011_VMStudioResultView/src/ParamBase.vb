@@ -47,6 +47,11 @@ Public Class ParamBase
         End If
 
         m_paramPageList.Clear()
+        Do While m_tabControl.TabPages.Count > 0
+            Dim oldPage As TabPage = m_tabControl.TabPages(0)
+            m_tabControl.TabPages.RemoveAt(0)
+            oldPage.Dispose()
+        Loop
         m_tabControl.TabPages.Clear()
         ' The setting is kept by reference. The pages write into this same object, which
         ' GetLayerSetting hands back to the dialog.
