@@ -62,6 +62,7 @@ Public Class PiePropertyPage
         pieStartAngleTrack.Value = m_pieSetting.pieBeginAngle
         edgePercentTrack.Value = m_pieSetting.pieEdgePercent
         PieDepthTrack.Value = m_pieSetting.pieDepth
+        Return True
     End Function
 
 #End Region
@@ -79,6 +80,7 @@ Public Class PiePropertyPage
         m_pieSetting.pieBeginAngle = pieStartAngleTrack.Value
         m_pieSetting.pieEdgePercent = edgePercentTrack.Value
         m_pieSetting.pieDepth = PieDepthTrack.Value
+        Return True
     End Function
 
 #End Region
