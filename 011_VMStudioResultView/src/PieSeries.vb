@@ -178,6 +178,7 @@ Public Class PieSeries
         ns.Values.FillFromEnumerable(data)
 
         ns.Labels.Clear()
+        ns.Detachments.Clear()
         If XCol <> "" Then
 
             Dim i As Integer
