@@ -37,8 +37,8 @@ Public Class LineSeries
 
 
     ''' <summary>
-    ''' Same marker-to-legend-shape mapping as the point series, except Cylinder maps to
-    ''' Cylinder here. Unlisted styles return the enum's default value.
+    ''' Same marker-to-legend-shape mapping as the point series. Unlisted styles return the
+    ''' enum's default value.
     ''' </summary>
     Private Function GetLegendMark(ByVal mark As MarkerStyle) As Nevron.NChart.LegendMarkShape
         Select Case mark

@@ -29,7 +29,7 @@ Public Class PointSeries
             Case Nevron.NChart.PointStyle.Pyramid : Return Nevron.NChart.LegendMarkShape.Cone
             Case Nevron.NChart.PointStyle.InvertedPyramid : Return Nevron.NChart.LegendMarkShape.InvertedCone
             Case Nevron.NChart.PointStyle.Cross : Return Nevron.NChart.LegendMarkShape.Cross
-            Case Nevron.NChart.PointStyle.Cylinder : Return Nevron.NChart.LegendMarkShape.Bar
+            Case Nevron.NChart.PointStyle.Cylinder : Return Nevron.NChart.LegendMarkShape.Cylinder
             Case Nevron.NChart.PointStyle.DiagonalCross : Return Nevron.NChart.LegendMarkShape.DiagonalCross
             Case Nevron.NChart.PointStyle.Sphere : Return Nevron.NChart.LegendMarkShape.Cylinder
             Case Nevron.NChart.PointStyle.Ellipse : Return Nevron.NChart.LegendMarkShape.Cylinder
@@ -189,6 +189,8 @@ Public Class PointSeries
             For i = 0 To count - 1
                 _dataColors(i) = _colorGen.GetDataColor(wData(i))
             Next i
+        Else
+            _useColorCol = False
         End If
 
     End Function
