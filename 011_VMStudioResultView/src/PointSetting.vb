@@ -66,6 +66,7 @@ Public Class PointSetting
         ht(Key_PointType) = m_pointType
         ' The table holds the unscaled Single, not the pointSize integer.
         ht(Key_PointSize) = m_pointSize
+        Return rc
     End Function
 
     Public Overrides Function FillPropertyFromLayer(ByVal layer As BLayer) As Boolean
