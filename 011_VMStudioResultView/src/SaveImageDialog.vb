@@ -185,6 +185,7 @@ Public Class SaveImageDialog
             Return DialogResult.OK
         End If
         _mainObj.SaveToImageFile(_fileName, _size, _pixel, _format, _quality, _gray)
+        Return DialogResult.OK
     End Function
 
 #End Region
@@ -242,6 +243,7 @@ Public Class SaveImageDialog
             _fileName = dialog.FileName
             Me.DialogResult = DialogResult.OK
         End If
+        dialog.Dispose()
     End Sub
 
 #End Region
