@@ -35,6 +35,8 @@ Public Class ScatterSetting
     ' Stored as a Boolean, because FillPropertyFromLayer accepts only a Boolean under this key.
     hTable.Item(Key_ScatterUseXVal) = m_useXVal
 
+    Return True
+
   End Function
 #End Region
 
