@@ -90,6 +90,10 @@ Friend Class ScriptUtil
 
             End If
 
+            If (File.Exists(temp_edf)) Then
+                File.Delete(temp_edf)
+            End If
+
             Return Nothing
         End If
 
