@@ -548,15 +548,15 @@ Namespace Global.VMStudio.ResultView
         If _layers.Dimension = ChartDimension.Chart2D Then
             If IsNothing(_drawTool) Then
                 '-2D doesn't alow axes too dense
-                _viewDimension = ChartDimension.Chart2D
+                Me.Dimension = ChartDimension.Chart2D
                 If _depth < _layers.Count * 10 Then _depth = _layers.Count * 10
             ElseIf Not _drawTool.GetType Is GetType(DataTransposeTool) Then
                 '-2D doesn't alow axes too dense, DataTransposeTool keeps its dimension
-                _viewDimension = ChartDimension.Chart2D
+                Me.Dimension = ChartDimension.Chart2D
                 If _depth < _layers.Count * 10 Then _depth = _layers.Count * 10
             End If
         Else
-            _viewDimension = ChartDimension.Chart3D
+            Me.Dimension = ChartDimension.Chart3D
         End If
     End Sub
     Private Sub ViewSetting()
@@ -741,6 +741,7 @@ Namespace Global.VMStudio.ResultView
     End Sub
     Public Sub ResetZoom()
         _nview.Zoom = 100
+        _Zoom = 100
     End Sub
     Public Sub ResetRotation()
         _nview.PerspectiveAngle = 0
