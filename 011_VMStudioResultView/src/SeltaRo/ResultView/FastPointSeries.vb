@@ -223,10 +223,16 @@ Namespace Global.VMStudio.ResultView
 				ReDim _dataColors(XLength)
 				' Categories are registered before any point is coloured, so each value maps to a
 				' fixed colour.
-				_colorGen.RegistData(oneCol)
-				For i = 0 To XLength - 1
-					_dataColors(i) = _colorGen.GetDataColor(oneCol(i))
-				Next
+				If Not IsNothing(oneCol) Then
+					_colorGen.RegistData(oneCol)
+					For i = 0 To XLength - 1
+						_dataColors(i) = _colorGen.GetDataColor(oneCol(i))
+					Next
+				Else
+					_useColorCol = False
+				End If
+			Else
+				_useColorCol = False
 			End If
 		End Function
 
