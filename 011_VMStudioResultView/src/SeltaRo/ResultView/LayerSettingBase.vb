@@ -165,6 +165,7 @@ Public Class LayerSettingBase
         layer.propList(Key_WCol) = m_WCol
         layer.propList(Key_UCol) = m_UCol
 
+        Return True
     End Function
 
     ''' <summary>
