@@ -17,6 +17,7 @@ Public Class SeriesCollection
         End Get
         Set(ByVal Value As Series)
             List(index) = Value
+            Renumbering()
         End Set
     End Property
 
@@ -37,7 +38,7 @@ Public Class SeriesCollection
     End Sub
 
     Public Sub Remove(ByVal value As Series)
-        If IsNothing(value) Then
+        If Not IsNothing(value) Then
             If Me.Contains(value) Then
                 value.Dispose()
             End If
