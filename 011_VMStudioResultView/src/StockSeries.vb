@@ -13,44 +13,44 @@ Public Class StockSeries
     ''' 終値を表示するか
     ''' </summary>
     <System.ComponentModel.DefaultValue(True)> _
-    Public Property StockCloseValVisible() As Boolean
+    Public Property StockCloseValVisible() As Boolean = True
     ''' <summary>
     ''' キャンドル足の奥行き
     ''' </summary>
     ''' <remarks>0-100</remarks>
     <System.ComponentModel.DefaultValue(20)> _
-    Public Property StockDepthPercent() As Integer
+    Public Property StockDepthPercent() As Integer = 20
     ''' <summary>
     ''' 下降キャンドルの色
     ''' </summary>
     <System.ComponentModel.DefaultValue(GetType(System.Drawing.Color), "Red")> _
-    Public Property StockDownColor() As System.Drawing.Color
+    Public Property StockDownColor() As System.Drawing.Color = System.Drawing.Color.Red
     ''' <summary>
     ''' 高値-安値のラインを表示するか
     ''' </summary>
     <System.ComponentModel.DefaultValue(True)> _
-    Public Property StockHighLowLineVisible() As Boolean
+    Public Property StockHighLowLineVisible() As Boolean = True
     ''' <summary>
     ''' 始値を表示するか
     ''' </summary>
     <System.ComponentModel.DefaultValue(True)> _
-    Public Property StockOpenValVisible() As Boolean
+    Public Property StockOpenValVisible() As Boolean = True
     ''' <summary>
     ''' スタイル
     ''' </summary>
     <System.ComponentModel.DefaultValue(GetType(VMStudio.ResultView.StockType), "Bar")> _
-    Public Property StockType() As StockType
+    Public Property StockType() As StockType = VMStudio.ResultView.StockType.Bar
     ''' <summary>
     ''' 上昇キャンドルの色
     ''' </summary>
     <System.ComponentModel.DefaultValue(GetType(System.Drawing.Color), "Blue")> _
-    Public Property StockUpColor() As System.Drawing.Color
+    Public Property StockUpColor() As System.Drawing.Color = System.Drawing.Color.Blue
     ''' <summary>
     ''' キャンドル足の横幅
     ''' </summary>
     ''' <remarks>0.1-10</remarks>
     <System.ComponentModel.DefaultValue(80)> _
-    Public Property StockWidth() As Integer
+    Public Property StockWidth() As Integer = 80
     Public Sub New()
         MyBase.New()
     End Sub
@@ -216,6 +216,7 @@ Public Class StockSeries
         End If
         xAxis.Title = WCol
         yAxis.Title = XCol & "/" & YCol & "/" & ZCol & "/" & VCol
+        Return True
     End Function
 
     Public Overrides Function GetDetailedChartType() As BaseSetting.BaseChartType
