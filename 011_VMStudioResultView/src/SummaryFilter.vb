@@ -218,7 +218,7 @@ Public Class SummaryFilter
         End If
 
         ' autoAdjust may raise histCount and widen the range.
-        If (autoAdjust) Then
+        If (autoAdjust AndAlso maxVal > minVal) Then
             CheckHistParameter(histCount, maxVal, minVal)
         End If
 
@@ -255,6 +255,7 @@ Public Class SummaryFilter
 
         ' e.g. range 0 to 100 with width 15 gives 7 bins; width must not be 0.
         Dim histCount As Integer = CType(Math.Ceiling((maxVal - minVal) / width), Integer)
+        maxVal = minVal + width * histCount
 
         Return ApplyHist(ds, valCol, histCount, False, False, maxVal, minVal)
 
