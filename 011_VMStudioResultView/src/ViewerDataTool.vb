@@ -190,6 +190,7 @@ Public Class MatrixTool
         newBlock.Layers.Add(newLayer)
         newBlock.Legend.Visible = False
 
+        newLayer.DataSheet = ds
         newLayer.XCol = XCol
         newLayer.YCol = YCol
         newLayer.ZCol = ""
@@ -200,7 +201,7 @@ Public Class MatrixTool
         Dim ty As String = ds.colType(YCol).Name
 
         If XCol = YCol Then
-            YCol = ""
+            newLayer.YCol = ""
             If tx = "String" Then
                 newLayer.ChartType = VMStudio.ResultView.ChartType.CountBar
             Else
