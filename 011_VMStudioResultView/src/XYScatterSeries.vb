@@ -154,18 +154,22 @@ Public MustInherit Class XYScatterSeries
 
     ''' <summary>
     ''' The corners are passed in as given, without the reordering done in SelectRegion. The script
-    ''' joins the X and Y conditions with "and".
+    ''' joins the X and Y conditions with "and", or uses only the X condition in X-only selection mode.
     ''' </summary>
     Public Overrides Function GetSelectScript(ByVal p_from As NVector, ByVal p_to As NVector, ByVal xAxis As ChartAxis, ByVal yAxis As ChartAxis, ByVal zAxis As ChartAxis) As String
         '軸選択文字列の取得
         Dim SelXStr As String = ScriptUtil.GetAxisSelectScript(_XColName, xAxis, p_from.X, p_to.X)
         Dim SelYStr As String = ScriptUtil.GetAxisSelectScript(_YColName, yAxis, p_from.Y, p_to.Y)
+        Dim SelYPart As String = ""
+        If Not XValSelectionMode Then
+            SelYPart = "  and " & SelYStr & vbCrLf
+        End If
 
         'スクリプトの作成
         Dim script As String = _
             "result = sel( " & vbCrLf & _
             "  " & SelXStr & vbCrLf & _
-            "  and " & SelYStr & vbCrLf & _
+            SelYPart & _
             "  , table );" & vbCrLf
 
         Return script
