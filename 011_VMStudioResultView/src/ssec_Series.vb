@@ -95,30 +95,36 @@ Public Class DataSheet
 
     Public Function Cell(ByVal irow As Integer, ByVal icol As Integer, ByRef value As Double) As Boolean
         value = Me(irow, icol)
+        Return True
     End Function
 
     Public Function Cell(ByVal irow As Integer, ByVal icol As Integer, ByRef value As String) As Boolean
         value = Me(irow, icol)
+        Return True
     End Function
 
 
     Public Function Cell(ByVal irow As Integer, ByVal icol As Integer, ByRef value As Integer) As Boolean
         value = Me(irow, icol)
+        Return True
     End Function
 
     Public Function Cell(ByVal irow As Integer, ByVal colName As String, ByRef value As Double) As Boolean
         ' An unknown column name gives index -1, and the read then throws.
         value = Me(irow, IndexOf(m_Titles, colName))
+        Return True
     End Function
 
 
     Public Function Cell(ByVal irow As Integer, ByVal colName As String, ByRef value As String) As Boolean
         value = Me(irow, IndexOf(m_Titles, colName))
+        Return True
     End Function
 
 
     Public Function Cell(ByVal irow As Integer, ByVal colName As String, ByRef value As Integer) As Boolean
         value = Me(irow, IndexOf(m_Titles, colName))
+        Return True
     End Function
 
 #End Region
@@ -294,8 +300,12 @@ Public Class DataSheet
         If IsNothing(colTypes) Then
 
             ' Types are inferred from the first data row only. A file holding just a title line
-            ' has no list(0) here and throws. If this row has fewer fields than the column count,
-            ' it throws too.
+            ' has no data row and is left unloaded. If this row has fewer fields than the column
+            ' count, it throws.
+            If list.Count = 0 Then
+                m_isLoaded = False
+                Return
+            End If
             strData = list(0)
             colData = Split(strData, ",")
 
@@ -411,6 +421,7 @@ Public Class DataSheet
             ' selection is reset to all False above.
             m_colTypes(i) = m_datasheet(i).GetValue(0).GetType
         Next
+        Return True
     End Function
 #End Region
 
