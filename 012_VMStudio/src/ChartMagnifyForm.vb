@@ -118,6 +118,7 @@ Public Class ChartMagnifyForm
             cv.Active = True
         End If
 
+        Return True
     End Function
 
     Public Sub RedrawChart()
@@ -125,7 +126,7 @@ Public Class ChartMagnifyForm
 
         If m_chart Is Nothing Then Return
 
-        cv = m_chart
+        cv = TryCast(m_chart, ChartViewer)
         If cv Is Nothing Then Return
 
         ' チャートの再描画
