@@ -316,6 +316,12 @@ Public Class ChartStepControl
                 If i = Me.m_devN - 1 Then
                     m_spacePanel = thisControl
                     m_chartPanels.RemoveAt(i)
+                ElseIf i < m_chartPanels.Count - 1 Then
+                    thisControl.Parent.Controls.Remove(CType(m_LRsplitters.Item(i), Splitter))
+                    thisControl.Parent.Controls.Remove(thisControl)
+                    m_chartPanels.RemoveAt(i)
+                    m_LRsplitters.RemoveAt(i)
+                    Exit For
                 Else
                     m_spacePanel = CType(thisControl.Parent, OneChartPanelControl)
                     thisControl.Parent.Controls.Clear() ' 残った空パネルは削除
@@ -349,7 +355,12 @@ Public Class ChartStepControl
 
             If thisControl.GetChart Is Nothing Then
 
-                If i = 0 Then
+                If i < m_chartPanels.Count - 1 Then
+                    thisControl.Parent.Controls.Remove(CType(m_LRsplitters.Item(i), Splitter))
+                    thisControl.Parent.Controls.Remove(thisControl)
+                    m_chartPanels.RemoveAt(i)
+                    m_LRsplitters.RemoveAt(i)
+                ElseIf i = 0 Then
                     m_basePanel.Controls.Clear()
                     m_chartPanels.RemoveAt(i)
                 Else
@@ -357,7 +368,7 @@ Public Class ChartStepControl
                     ' （次の要素を削除する際に可能なように）
                     Dim prevToThisPanel As OneChartPanelControl
                     Dim prevToThisChart As ChartViewer
-                    ' An empty panel after the first collapses back into the container that was
+                    ' An empty last panel collapses back into the container that was
                     ' split for it. The container is cleared, gets the left neighbour's chart
                     ' back, and replaces both panels in the list. With panels [A, B, empty] the
                     ' result is [A, container holding B], and the splitter between B and the empty
