@@ -173,7 +173,7 @@ Public Class clsChartViewers
         Dim e As IDictionaryEnumerator = m_chartContentTable.GetEnumerator
 
         While (e.MoveNext)
-            If TypeOf chart Is ChartViewer Then
+            If TypeOf e.Key Is ChartViewer Then
                 chart = DirectCast(e.Key, ChartViewer)
                 If Not IsNothing(chart) Then
                     chart.Redraw(False)
