@@ -102,10 +102,10 @@ Public Class frmResultForm
         m_viewer.Init(sysInfo, myInfo, Me, ontop, dohandling)
         '↓追加
         m_viewer.SetParameter(scrnDefFile)
-        m_viewer.GetPanel.m_outputDefFile = Trim(outputDefFile)
         If Trim(outputDefFile) = "" Then
             outputDefFile = myInfo & "A"
         End If
+        m_viewer.GetPanel.m_outputDefFile = Trim(outputDefFile)
 
         If ontop = False Then
             Me.Timer1.Interval = 10000
