@@ -189,10 +189,10 @@ Friend Class TestForm
                     Next i
                 Else
                     For i = 0 To field_num - 1
-                        ' Only columns still "I" are tested again, so a column keeps the type of
-                        ' its first non-integer value. An empty field fails both conversions and
+                        ' Columns not yet "S" are tested again, so a column becomes "S" once any
+                        ' value is not numeric. An empty field fails both conversions and
                         ' gives "S".
-                        If attrTypes(i).CompareTo("I") = 0 Then
+                        If attrTypes(i).CompareTo("S") <> 0 Then
 
                             Dim item As String
                             ' A row with fewer fields than the first line throws here, so the
