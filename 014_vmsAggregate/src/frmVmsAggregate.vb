@@ -79,7 +79,9 @@ Public Class frmVmsAggregate
             ' The script goes to a host temp file; run closes the form itself on both success and
             ' exception.
             scriptFile = m_vmsObj.getOneTempFile()
-            makeScriptFile(scriptFile)
+            If makeScriptFile(scriptFile) = False Then
+                Return success
+            End If
             If m_vmsObj.runScript(scriptFile) Then
                 ' Settings are saved only after the script has run.
                 makeInfo()
@@ -674,6 +676,8 @@ Public Class frmVmsAggregate
 
     Private Sub CheckedListBoxKey_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckedListBoxKey.SelectedIndexChanged
         Dim y As Integer = CheckedListBoxKey.SelectedIndex
-        m_checkedListBoxPreviousIndex = y
+        If System.Windows.Forms.Control.MouseButtons = System.Windows.Forms.MouseButtons.None Then
+            m_checkedListBoxPreviousIndex = y
+        End If
     End Sub
 End Class
