@@ -141,11 +141,13 @@ Module modCommon
         Dim fi As New System.IO.FileInfo(inputFile)
         Dim maxSz As Long = fi.Length
         Dim rEnc As New System.IO.StreamReader(inputFile, inputEnc)
-        Dim wEnc As New System.IO.StreamWriter(outputFile, False, outputEnc)
+        Dim wEnc As System.IO.StreamWriter = Nothing
         Dim readByte As Long = 0
         Dim s As String
         Dim callbackByteCnt As Long = 0
         Dim rowCnt As Integer = 0
+        Try
+        wEnc = New System.IO.StreamWriter(outputFile, False, outputEnc)
         While Not rEnc.EndOfStream
             s = rEnc.ReadLine()
             ' Counts only the line text, without line terminators or a byte-order mark, so the
@@ -169,8 +171,10 @@ Module modCommon
                 End If
             End If
         End While
-        rEnc.Close()
-        wEnc.Close()
+        Finally
+            rEnc.Close()
+            If wEnc IsNot Nothing Then wEnc.Close()
+        End Try
         Return 0
     End Function
     Function getTmpFolderName(rootFolder As String) As String
