@@ -487,9 +487,26 @@ Public Class RemoveGroupByRowExpansionIndicatorsCreationFilter : Implements IUIE
     Private expandedImagePath As String = String.Empty
     Private collapsedImagePath As String = String.Empty
     Private useCustomIndicator As Boolean = False
+    Private expandedImage As System.Drawing.Image = Nothing
+    Private collapsedImage As System.Drawing.Image = Nothing
 
     Public Sub New()
     End Sub
+
+    Private Function getIndicatorImage(ByVal expanded As Boolean) As System.Drawing.Image
+        If expanded Then
+            If Me.expandedImage Is Nothing Then Me.expandedImage = loadIndicatorImage(Me.expandedImagePath)
+            Return Me.expandedImage
+        End If
+        If Me.collapsedImage Is Nothing Then Me.collapsedImage = loadIndicatorImage(Me.collapsedImagePath)
+        Return Me.collapsedImage
+    End Function
+
+    Private Function loadIndicatorImage(ByVal path As String) As System.Drawing.Image
+        Using src As System.Drawing.Image = System.Drawing.Image.FromFile(path)
+            Return New System.Drawing.Bitmap(src)
+        End Using
+    End Function
 
     Public Sub New(ByVal expandedImagePath As String, ByVal collapsedImagePath As String, ByVal useCustomIndicator As Boolean)
 
@@ -532,10 +549,9 @@ Public Class RemoveGroupByRowExpansionIndicatorsCreationFilter : Implements IUIE
 
                 ' Create customized indicators and draw them as images
                 ' UIElements
-                Dim imagePath As String = IIf(row.IsExpanded, Me.expandedImagePath, Me.collapsedImagePath)
 
                 ' Create the image element
-                Dim img As Infragistics.Win.ImageUIElement = New ImageUIElement(parent.Parent, System.Drawing.Image.FromFile(imagePath))
+                Dim img As Infragistics.Win.ImageUIElement = New ImageUIElement(parent.Parent, getIndicatorImage(row.IsExpanded))
                 img.Rect = parent.Rect
 
                 ' Create a color map for the image
