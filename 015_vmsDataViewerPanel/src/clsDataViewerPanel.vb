@@ -425,6 +425,7 @@ Cleanup:
        ByVal fontName As String, ByVal fontSize As String, ByVal fontStyle As String) As Boolean
         add_one_sheetX(sheetPath, sheetName, sheetAtr, isMadeByScript, fontName, fontSize, fontStyle)
         dispMe(Nothing)
+        add_one_sheet = True
     End Function
 
     Public Function add_one_sheetX( _
@@ -625,6 +626,7 @@ Cleanup:
         vInfo = form.runByScriptCore(False, infoFile)
         form.Close()
         form = Nothing
+        add_one_sheet_by_script = vInfo IsNot Nothing
     End Function
 
     Public Function add_one_sheet_by_script(ByRef viewer As vmstudioDataViewer.ctlVmsDataViewer, ByRef scriptSrc As String) As Boolean
@@ -646,12 +648,13 @@ Cleanup:
         form.setMyScriptParameter(inputList, outputList, scriptSrc)
         form.RichTextBox1.Text = form.script.getRunScript(1) & form.script.getFullScript(1, "データ操作.Script", 500000000)
 
-        form.runByScriptCore(True, "")
+        vInfo = form.runByScriptCore(True, "")
         form.Close()
         form = Nothing
 
         ' Afterwards the view is refocused on the input sheet, not on the new output.
         dispMe(search_vInfo_by_name(viewer.dsName))
+        add_one_sheet_by_script = vInfo IsNot Nothing
     End Function
 
     Public Sub closeAllViewers()
@@ -912,7 +915,7 @@ Cleanup:
                         Return ""
                     End If
                     If result = "" Then
-                        result = form.getGuiParameter(keyNo, vinfoTmpCmdStr, cmdScriptStr)
+                        result = form.getGuiParameter(keyNo, vinfoTmpCmdStr, vinfoScriptStr)
                     Else
                         result = result & vbCrLf & form.getGuiParameter(keyNo, vinfoTmpCmdStr, vinfoScriptStr)
                     End If
@@ -1008,6 +1011,9 @@ Cleanup:
         FileClose(int1)
 
 Cleanup:
+        If Err.Number <> 0 And outFileNo <> 0 Then
+            FileClose(outFileNo)
+        End If
 
     End Sub
 
