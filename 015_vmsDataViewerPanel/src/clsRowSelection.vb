@@ -655,6 +655,9 @@ Public Class clsRowSelection
                 ElseIf "≠".Equals(topRow("条件演算")) Then
                     condStr = "table(""" & topRow("列名") & """)!=" & Trim(Me.rowSelGrid.Rows(idx).Cells("対象").Text)
                 End If
+                If Trim(Me.rowSelGrid.Rows(idx).Cells("対象").Text) = "" Then
+                    condStr = ""
+                End If
                 ' Returns True even when the operator matches none of the six. condStr then stays
                 ' empty, and setScript skips empty conditions.
                 changeFlag = True
