@@ -312,7 +312,9 @@ Public Class frm操作指定
         Me.RichTextBox1.Text = ""
         setScriptCore(True, True, newSheetName)
 
-        Call Me.saveInfoFile(infoFile)
+        If Me.saveInfoFile(infoFile) = False Then
+            Return False
+        End If
 
         Return True
     End Function
@@ -676,6 +678,9 @@ oops:
         Dim fn As Int16 = FreeFile()
 
         FileOpen(fn, fileName, OpenMode.Output, OpenAccess.Default, OpenShare.Default)
+        If Err.Number <> 0 Then
+            Return False
+        End If
 
         ' Trailing CR and LF characters are trimmed from the script before it is written as the
         ' first part of the file.
@@ -746,6 +751,7 @@ oops:
         PrintLine(fn, "$$$end")
 
         FileClose(fn)
+        Return True
     End Function
 
     Public Function inputColNameCheck(ByVal fileName As String) As Boolean
@@ -784,7 +790,7 @@ oops:
             vg = Nothing
             For i = 0 To Me.m_inputVInfo.Length - 1
                 ' Lines for sheets that are not among the current inputs are not checked.
-                If Me.m_inputVInfo(i).sheetName = columnName(0) Then
+                If Not Me.m_inputVInfo(i) Is Nothing AndAlso Me.m_inputVInfo(i).sheetName = columnName(0) Then
                     vg = Me.m_inputVInfo(i).body
                     Exit For
                 End If
@@ -837,7 +843,9 @@ oops:
         ' helpers, and is deleted on every path that returns normally. File.Copy does not
         ' overwrite, so if a ".clo" file is already present it throws, and the function returns
         ' False through err.
+        Dim cloCreated As Boolean = False
         System.IO.File.Copy(fileName, prevInfoFile)
+        cloCreated = True
 
         Dim defStr As String
         Dim fv As Int16 = FreeFile()
@@ -1033,6 +1041,9 @@ oops:
         Return setMyScriptParameter(inputSheetName, outputSheetName, Me.RichTextBox1.Text)
 err:
         FileClose(fv)
+        If cloCreated Then
+            System.IO.File.Delete(prevInfoFile)
+        End If
         Return False
     End Function
 
