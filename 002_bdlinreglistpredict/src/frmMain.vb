@@ -596,6 +596,7 @@ Public Class frmMain
 
         m_vmsObj.m_ifoFile = existing_ifoFile
         m_vmsObj.infoReader = existingInfoReader
+        m_vmsObj.infoReader.read_info_file(m_vmsObj.m_ifoFile)
 
         Return result
 

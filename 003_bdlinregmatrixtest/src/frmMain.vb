@@ -552,6 +552,7 @@ Public Class frmMain
         End If
         m_vmsObj.m_ifoFile = m_ifoFile
         m_vmsObj.infoReader = infoReader
+        m_vmsObj.infoReader.read_info_file(m_vmsObj.m_ifoFile)
 
         Return retValue
     End Function
