@@ -483,6 +483,7 @@ Public Class frmMain
         Dim i, num_of_selected_cell As Integer
         Dim selected_row, selected_col As Integer
 
+        If e.RowIndex < 0 Then Return
         num_of_selected_cell = FrmGridView.SelectedCells.Count
         ' With one cell selected, that cell toggles. i is still 0 here, so SelectedCells(0) is the
         ' clicked cell.
