@@ -219,7 +219,7 @@ Inherits XYScatterSeries
     End Function
 
     Public Overrides Function SetData(ByVal ds As Object, ByVal XCol As String, ByVal YCol As String, ByVal ZCol As String, ByVal VCol As String, ByVal WCol As String, ByVal UCol As String, ByVal xAxis As ChartAxis, ByVal yAxis As ChartAxis, ByVal zAXis As ChartAxis) As Boolean
-        MyBase.SetData(ds, XCol, YCol, ZCol, VCol, WCol, UCol, xAxis, yAxis, zAXis)
+        Dim result As Boolean = MyBase.SetData(ds, XCol, YCol, ZCol, VCol, WCol, UCol, xAxis, yAxis, zAXis)
 
         'バブル
         Dim X, Y As System.Collections.IList
@@ -245,7 +245,7 @@ Inherits XYScatterSeries
                 X = StringUtil.ReadMultiCol(ds, XCol)
                 ' The first value decides the type. Text values are replaced by sorted label
                 ' indices, and the axis becomes a dimension axis over 0..label count - 1.
-                If X(0).GetType.Name = "String" Then
+                If X.Count > 0 AndAlso X(0).GetType.Name = "String" Then
                     X = GetXLabelIndex(X)
                     xAxis.Clear()
                     xAxis.Type = ChartAxisType.Dimension
@@ -342,6 +342,7 @@ Inherits XYScatterSeries
             If UCol <> "" Then
                 ' バブルカラー設定
                 oneCol = DSUtil.GetOneCol(ds, UCol)
+                If IsNothing(oneCol) Then _useColorCol = False : Return result
                 _colorGen = New ColorUtil
                 _useColorCol = True
                 ' Allocates nRow + 1 entries. Only 0..nRow - 1 are filled, by row index, and
@@ -357,6 +358,7 @@ Inherits XYScatterSeries
                 _useColorCol = False
             End If
         End With
+        Return result
     End Function
 
     Public Overrides Sub InitStyle()

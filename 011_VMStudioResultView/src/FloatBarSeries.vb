@@ -235,7 +235,7 @@ Public Class FloatBarSeries
         bar.EndValues.FillFromEnumerable(DS2)
         yAxis.SetMinMaxVal(DS2, False)
 
-        Return (False)
+        Return (True)
     End Function
 
 

@@ -152,7 +152,7 @@ Public Class PointSeries
                                        ByVal WCol As String, ByVal UCol As String, ByVal xAxis As ChartAxis, ByVal yAxis As ChartAxis, ByVal zAXis As ChartAxis) As Boolean
 
 
-        MyBase.SetData(ds, XCol, YCol, ZCol, VCol, WCol, UCol, xAxis, yAxis, zAXis)
+        Dim result As Boolean = MyBase.SetData(ds, XCol, YCol, ZCol, VCol, WCol, UCol, xAxis, yAxis, zAXis)
         Dim ns As Nevron.NChart.NPointSeries = _series
 
         ' A Z column switches the chart to 3D, and the Z axis is forced numeric and rescaled
@@ -179,6 +179,7 @@ Public Class PointSeries
             ' line up one-to-one with points.
             Dim count As Integer = DirectCast(ns, Nevron.NChart.NSeries).Values.Count
             Dim wData As Array = DSUtil.GetOneCol(ds, WCol)
+            If IsNothing(wData) Then _useColorCol = False : Return result
             _colorGen = New ColorUtil
             _useColorCol = True
             ' ReDim takes an upper bound, so this allocates count + 1 entries, e.g. 10 points
@@ -193,6 +194,7 @@ Public Class PointSeries
             _useColorCol = False
         End If
 
+        Return result
     End Function
 
     Public Overloads Overrides Function GetDetailedChartType() As BaseSetting.BaseChartType

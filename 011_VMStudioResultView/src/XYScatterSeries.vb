@@ -202,7 +202,7 @@ Public MustInherit Class XYScatterSeries
             data = StringUtil.ReadMultiCol(ds, XCol)
             ' The type of the first X value decides the axis. A String column becomes a category
             ' axis whose labels are the values and whose X positions are 0 to n-1.
-            Select Case data(0).GetType.Name
+            Select Case If(data.Length > 0, data(0).GetType.Name, "")
                 Case "String"
                     xAxis.Type = ChartAxisType.Dimension
                     xAxis.Labels = CType(data, String())

@@ -181,11 +181,10 @@ Namespace Global.VMStudio.ResultView
 		End Function
 
 		''' <summary>
-		''' There is no Return, so the result is always the Boolean default False, whatever the base
-		''' returned.
+		''' Returns what the base returned.
 		''' </summary>
 		Public Overrides Function SetData(ByVal ds As Object, ByVal XCol As String, ByVal YCol As String, ByVal ZCol As String, ByVal VCol As String, ByVal WCol As String, ByVal UCol As String, ByVal xAxis As ChartAxis, ByVal yAxis As ChartAxis, ByVal zAXis As ChartAxis) As Boolean
-			MyBase.SetData(ds, XCol, YCol, ZCol, VCol, WCol, UCol, xAxis, yAxis, zAXis)
+			Dim result As Boolean = MyBase.SetData(ds, XCol, YCol, ZCol, VCol, WCol, UCol, xAxis, yAxis, zAXis)
 			Dim pointSeries As NPointSeries = _series
 			Dim i As Integer
 			Dim oneCol As Array
@@ -234,6 +233,7 @@ Namespace Global.VMStudio.ResultView
 			Else
 				_useColorCol = False
 			End If
+			Return result
 		End Function
 
 		Public Overrides Function GetDetailedChartType() As BaseSetting.BaseChartType

@@ -170,9 +170,8 @@ Namespace Global.VMStudio.ResultView
 
 			If XCol <> "" Then
 				oneCol_X = StringUtil.ReadMultiCol(ds, XCol)
-				' The type of the first element decides the axis type. An empty X column throws
-				' here.
-				If oneCol_X(0).GetType.Name = "String" Then
+				' The type of the first element decides the axis type.
+				If oneCol_X.Length > 0 AndAlso oneCol_X(0).GetType.Name = "String" Then
 					xAxis.Type = ChartAxisType.Dimension
 					xAxis.Labels = CType(oneCol_X, String())
 					' Text X values become category labels. The points sit at row indices
