@@ -36,32 +36,32 @@ Public Class SurfaceSeries
     ''' 配色パターン
     ''' </summary>       
     <System.ComponentModel.DefaultValue(GetType(VMStudio.ResultView.SurfaceColorStyle), "Thermography")> _
-    Public Property SurfaceColorStyle() As SurfaceColorStyle
+    Public Property SurfaceColorStyle() As SurfaceColorStyle = VMStudio.ResultView.SurfaceColorStyle.Thermography
     ''' <summary>
     ''' 枠線の設定
     ''' </summary>
     <System.ComponentModel.DefaultValue(GetType(VMStudio.ResultView.SurfaceFrameStyle), "Mesh")> _
-    Public Property SurfaceFrameStyle() As SurfaceFrameStyle
+    Public Property SurfaceFrameStyle() As SurfaceFrameStyle = VMStudio.ResultView.SurfaceFrameStyle.Mesh
     ''' <summary>
     ''' 最大値の時の色
     ''' </summary>
     <System.ComponentModel.DefaultValue(GetType(System.Drawing.Color), "Red")> _
-    Public Property SurfaceHighestColor() As System.Drawing.Color
+    Public Property SurfaceHighestColor() As System.Drawing.Color = System.Drawing.Color.Red
     ''' <summary>
     ''' 最小値の時の色
     ''' </summary>
     <System.ComponentModel.DefaultValue(GetType(System.Drawing.Color), "SkyBlue")> _
-    Public Property SurfaceLowestColor() As System.Drawing.Color
+    Public Property SurfaceLowestColor() As System.Drawing.Color = System.Drawing.Color.SkyBlue
     ''' <summary>
     ''' 変化点を滑らかにするか
     ''' </summary>
     <System.ComponentModel.DefaultValue(True)> _
-    Public Property SurfaceSmoothPalette() As Boolean
+    Public Property SurfaceSmoothPalette() As Boolean = True
     ''' <summary>
     ''' 変化点の枠線を表示するか
     ''' </summary>
     <System.ComponentModel.DefaultValue(True)> _
-    Public Property SurfacePaletteFrame() As Boolean
+    Public Property SurfacePaletteFrame() As Boolean = True
     ''' <summary>
     ''' 外観を何パーセント透かすか
     ''' </summary>
