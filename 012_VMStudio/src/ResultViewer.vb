@@ -670,10 +670,9 @@ Public Class ResultViewer
             Dim seper() As Char = tmp.ToCharArray
             ' Lines are split on commas only, with no quote handling. The first line fixes the
             ' column count and marks every column "I", and its values are never type-checked.
-            ' Later lines only re-test columns still marked "I": a value that is not an Int32 but
-            ' parses as Double gives "D", anything else gives "S". A column never goes back to
-            ' "I", and "D" is never re-tested. Example: lines "a,b,c", "1,2.5,x" and "3,4,5" give
-            ' "IDS".
+            ' Later lines re-test columns not yet "S": a value that is not an Int32 but parses
+            ' as Double gives "D", anything else gives "S". A column never goes back to "I".
+            ' Example: lines "a,b,c", "1,2.5,x" and "3,4,5" give "IDS".
             While sr.Peek > 0
                 Dim body = sr.ReadLine
                 Dim cols() As String = body.Split(seper)
@@ -688,7 +687,7 @@ Public Class ResultViewer
                     ' message box appears and the result is empty, because the type letters are
                     ' only appended after the loop.
                     For i = 0 To ncol - 1
-                        If vals(i).CompareTo("I") = 0 Then
+                        If vals(i).CompareTo("S") <> 0 Then
                             Dim tmpval As String = cols(i)
                             Dim dtemp As Double
                             Dim itemp As Integer
