@@ -40,6 +40,7 @@ Public Class AxisSelectPage
         XAxisCombo.Text = LayerSettingBase.GetXAxisStr(m_layerSetting.layerXAxis)
         ' Y軸の対応
         YAxisCombo.Text = LayerSettingBase.GetYAxisStr(m_layerSetting.layerYAxis)
+        Return True
     End Function
 
     Public Overridable Function WriteParamsToLayerSetting() As Boolean
@@ -47,6 +48,7 @@ Public Class AxisSelectPage
         m_layerSetting.layerXAxis = LayerSettingBase.GetXAxisEnum(XAxisCombo.Text)
         ' Y軸の対応付
         m_layerSetting.layerYAxis = LayerSettingBase.GetYAxisEnum(YAxisCombo.Text)
+        Return True
     End Function
 End Class
 

@@ -32,6 +32,7 @@ Public Class AreaPropertyPage
         Me.areaColorTextBox.BackColor = m_areaSetting.areaColor
         Me.areaColorDialog.Color = m_areaSetting.areaColor
         Me.separetorVisibleCheck.Checked = m_areaSetting.separatorVisible
+        Return True
     End Function
 
     Public Overridable Function WriteParamsToLayerSetting() As Boolean
@@ -39,6 +40,7 @@ Public Class AreaPropertyPage
         ' The colour is read from the dialog, not the swatch, so FillData must set the dialog too.
         m_areaSetting.areaColor = Me.areaColorDialog.Color
         m_areaSetting.separatorVisible = Me.separetorVisibleCheck.Checked
+        Return True
     End Function
 
     Private Sub areaWidthPercentTrack_ValueChanged(ByVal sender As Object, _

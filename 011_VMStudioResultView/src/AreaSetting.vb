@@ -70,6 +70,7 @@ Public Class AreaSetting
             .Item(Key_AreaSeparatorVisible) = Me.separatorVisible
             .Item(Key_AreaMultiMode) = Me.areaMultiMode
         End With
+        Return True
     End Function
 
     Public Overrides Function FillPropertyFromLayer(ByVal layer As BLayer) As Boolean

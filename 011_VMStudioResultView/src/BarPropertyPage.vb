@@ -51,6 +51,7 @@ Public Class BarPropertyPage
         BarColorDialog.Color = m_barSetting.layerDataColor
         BarColorText.BackColor = m_barSetting.layerDataColor
 
+        Return True
     End Function
 
     Public Overridable Function WriteParamsToLayerSetting() As Boolean
@@ -67,6 +68,7 @@ Public Class BarPropertyPage
         ' The dialog holds the chosen color, while BarColorText only shows it as a swatch.
         m_barSetting.layerDataColor = BarColorDialog.Color
 
+        Return True
     End Function
 
     Private Sub barWidthPercentTrack_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles barWidthPercentTrack.ValueChanged

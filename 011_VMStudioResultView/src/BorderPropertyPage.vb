@@ -44,6 +44,7 @@ Public Class BorderPropertyPage
         ' WriteParamsToLayerSetting saves the dialog colour, not the swatch, so the dialog must be
         ' seeded here too.
         borderColorDialog.Color = m_layerSetting.layerBorderColor
+        Return True
     End Function
 
     Public Overridable Function WriteParamsToLayerSetting() As Boolean
@@ -51,6 +52,7 @@ Public Class BorderPropertyPage
         m_layerSetting.layerBorderPattern = LayerSetting.GetBorderPatternEnum(borderPatternCombo.Text)
         m_layerSetting.layerBorderWidth = BorderWidthUpDown.Value
         m_layerSetting.layerBorderColor = borderColorDialog.Color
+        Return True
     End Function
 
 

@@ -50,6 +50,7 @@ Public Class DataLabelPage
         dataLabelTransPercentTrack.Text = CInt(m_layerSetting.layerDataLabelTransparency).ToString
         dataLabelTransTextBox.Text = CInt(m_layerSetting.layerDataLabelTransparency).ToString
 
+        Return True
     End Function
 
     Public Overridable Function WriteParamsToLayerSetting() As Boolean
@@ -60,6 +61,7 @@ Public Class DataLabelPage
         m_layerSetting.layerDataLabelLocation = LayerSetting.GetDataLabelLocationEnum(dataLabelLocationCombo.Text)
         ' The track bar is the source; the text box only mirrors it.
         m_layerSetting.layerDataLabelTransparency = dataLabelTransPercentTrack.Value
+        Return True
     End Function
 
     Private Sub dataLabelShowCheck_CheckedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dataLabelShowCheck.CheckedValueChanged

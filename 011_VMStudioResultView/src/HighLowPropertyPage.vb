@@ -49,6 +49,7 @@ Public Class HighLowPropertyPage
         lowAreaColorDialog.Color = m_highLowSetting.lowAreaColor
 
         separetorVisibleCheck.Checked = m_highLowSetting.highLowDropLineVisible
+        Return True
     End Function
 
 
@@ -58,6 +59,7 @@ Public Class HighLowPropertyPage
         m_highLowSetting.highAreaColor = highAreaColorDialog.Color
         m_highLowSetting.lowAreaColor = lowAreaColorDialog.Color
         m_highLowSetting.highLowDropLineVisible = separetorVisibleCheck.Checked
+        Return True
     End Function
 
     Private Sub highAreaColorButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles highAreaColorButton.Click

@@ -46,6 +46,7 @@ Public Class HistPropertyPage
         Me.histMinText.Text = CStr(m_histSetting.histMin)
         Me.histMaxText.Text = CStr(m_histSetting.histMax)
 
+        Return True
     End Function
 
     Public Overridable Function WriteParamsToLayerSetting() As Boolean

@@ -63,6 +63,7 @@ Public Class MarkerPropertyPage
 		' The text box is only a colour swatch; the dialog's colour is the value written back.
 		markerColorTextBox.BackColor = m_layerSetting.layerDataColor
 		markerColorDialog.Color = m_layerSetting.layerDataColor
+		Return True
 	End Function
 
 	''' <summary>
@@ -76,6 +77,7 @@ Public Class MarkerPropertyPage
 		m_layerSetting.layerMarkerSize = markerSizeTrack.Value
 		' Read from the dialog, which keeps its previous colour when the dialog is cancelled.
 		m_layerSetting.layerDataColor = markerColorDialog.Color
+		Return True
 	End Function
 
 	''' <summary>

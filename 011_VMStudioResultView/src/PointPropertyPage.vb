@@ -61,6 +61,7 @@ Public Class PointPropertyPage
             colorSelectButton.Enabled = True
         End If
 
+        Return True
     End Function
 
     Public Overridable Function WriteParamsToLayerSetting() As Boolean
@@ -70,6 +71,7 @@ Public Class PointPropertyPage
         ' The colour is taken from the dialog, which FillData seeded, not from the preview box.
         m_pointSetting.layerDataColor = PointColorDialog.Color
 
+        Return True
     End Function
 
     Private Sub pointSizeText_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles pointSizeText.ValueChanged

@@ -42,6 +42,7 @@ Public Class PolarPropertyPage
         ' closeContour
         startEndLineVisibleCheck.Checked = m_polarSetting.closeContour
 
+        Return True
     End Function
 
     '変更されたコントロールの内容を設定データに書き込む
@@ -53,6 +54,7 @@ Public Class PolarPropertyPage
 
         ' closeContour
         m_polarSetting.closeContour = startEndLineVisibleCheck.Checked
+        Return True
     End Function
 
     Private Sub PolarTypeCombo_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PolarTypeCombo.TextChanged

@@ -46,6 +46,7 @@ Partial Public Class RadarPropertyPage
     radarFillColorDialog.Color = m_radarSetting.radarAreaColor
 
 
+      Return True
   End Function
 
 
@@ -57,6 +58,7 @@ Partial Public Class RadarPropertyPage
 
     '// 塗りつぶしの色
     m_radarSetting.radarAreaColor = radarFillColorDialog.Color
+      Return True
   End Function
 
   ' 塗りつぶしの色関連のコントロールの使用可/不可

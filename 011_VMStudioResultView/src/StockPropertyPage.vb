@@ -54,6 +54,7 @@ Public Class StockPropertyPage
         highLowLineVisibleCheck.Checked = m_stockSetting.highLowLineVisible
         openValVisibleCheck.Checked = m_stockSetting.openValVisible
         closeValVisibleCheck.Checked = m_stockSetting.closeValVisible
+        Return True
     End Function
 
     Overridable Function WriteParamsToLayerSetting() As Boolean
@@ -64,6 +65,7 @@ Public Class StockPropertyPage
         m_stockSetting.highLowLineVisible = highLowLineVisibleCheck.Checked
         m_stockSetting.openValVisible = openValVisibleCheck.Checked
         m_stockSetting.closeValVisible = closeValVisibleCheck.Checked
+        Return True
     End Function
 #End Region
 

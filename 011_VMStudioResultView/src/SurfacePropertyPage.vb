@@ -69,6 +69,7 @@ Public Class SurfacePropertyPage
 
         ' 平面表示するか
         drawFlatCheck.Checked = m_surfaceSetting.drawFlat
+        Return True
     End Function
 
     Public Overridable Function WriteParamsToLayerSetting() As Boolean
@@ -100,6 +101,7 @@ Public Class SurfacePropertyPage
         ' 平面表示するか
         m_surfaceSetting.drawFlat = drawFlatCheck.Checked
 
+        Return True
     End Function
 
     Private Sub surfaceTypeThermographyRadio_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles surfaceTypeThermographyRadio.CheckedChanged

@@ -70,6 +70,7 @@ Partial Public Class BubblePropertyPage
         Me.bubbleTransTextBox.Text = CInt(m_bubbleSetting.bubbleTransPercent).ToString
 
 
+        Return True
     End Function
 
     Public Overridable Function WriteParamsToLayerSetting() As Boolean
@@ -83,6 +84,7 @@ Partial Public Class BubblePropertyPage
         m_bubbleSetting.layerDataColor = bubbleColorDialog.Color
         'バルブの透過度を書き込み
         m_bubbleSetting.bubbleTransPercent = Convert.ToSingle(bubbleTransPercentTrack.Value)
+        Return True
     End Function
 
 

@@ -38,6 +38,7 @@ Partial Public Class LinePropertyPage
         lineColorDialog.Color = m_lineSetting.lineColor
         lineColorTextBox.BackColor = m_lineSetting.lineColor
 
+        Return True
     End Function
 
     Public Overridable Function WriteParamsToLayerSetting() As Boolean
@@ -45,6 +46,7 @@ Partial Public Class LinePropertyPage
         m_lineSetting.lineWidth = LineWidthUpDown.Value
         ' The colour is read from the dialog, not from the swatch text box, which only shows it.
         m_lineSetting.lineColor = lineColorDialog.Color
+        Return True
     End Function
 
     Private Sub lineColorButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lineColorButton.Click
