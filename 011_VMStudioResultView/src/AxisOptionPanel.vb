@@ -111,6 +111,7 @@ Public Class AxisOptionPanel
         If dlg.ShowDialog(Me.ParentForm) = DialogResult.OK Then
             lab.BackColor = dlg.Color
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub ChangeCtlEnables(ByVal ctls() As Control, ByVal flag As Boolean)
@@ -332,6 +333,7 @@ Public Class AxisOptionPanel
             Me._font.RealFont = dlg.Font
             Me.ApplyFont()
         End If
+        dlg.Dispose()
     End Sub
 
 #End Region

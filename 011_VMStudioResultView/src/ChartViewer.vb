@@ -2078,6 +2078,7 @@ Do_ApplySingle:
         BorderLevel = 0
         dlg.ShowDialog(_MainChartControl.ImageExport, _MainChartControl.Size, Me.ParentForm)
         BorderLevel = temp
+        dlg.Dispose()
     End Sub
 
     Public Sub ShowPrintImageDialog()
@@ -2087,6 +2088,7 @@ Do_ApplySingle:
         BorderLevel = 0
         dlg.ShowDialog(_MainChartControl.PrintManager, Me.ParentForm)
         BorderLevel = temp
+        dlg.Dispose()
     End Sub
 
     ''' <summary>

@@ -369,6 +369,7 @@ Public Class OptionDialog
         If (d.ShowDialog(Me.ParentForm) = Windows.Forms.DialogResult.OK) Then
             Me.LabelLegendGridLineColorSample.BackColor = d.Color
         End If
+        d.Dispose()
     End Sub
 
 
@@ -397,6 +398,7 @@ Public Class OptionDialog
             _titleFont.RealFont = d.Font
             ApplyTitleFont()
         End If
+        d.Dispose()
     End Sub
 
     Private Sub PictureDrawDirec1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureDrawDirec1.Click

@@ -132,6 +132,7 @@ Public Class frmResultForm
             If ret = DialogResult.OK Then
                 testFileName = ofile.FileName
             End If
+            ofile.Dispose()
         End If
 
         SaveToFile = m_viewer.SaveResult(testFileName)
