@@ -443,8 +443,8 @@ Public Class AxisOptionPanel
             .Font = Me._font
 
             'Label()===================================================================
-            .TextFormatting = CType(CType(Me.ComboAxisLabelFormat.SelectedItem, ComboItem).value, ChartAxisTextFormat)
-            .TextLayout = CType(CType(Me.ComboAxisLabeDirection.SelectedItem, ComboItem).value, ChartAxisTextLayout)
+            If Me.ComboAxisLabelFormat.SelectedIndex >= 0 Then .TextFormatting = CType(CType(Me.ComboAxisLabelFormat.SelectedItem, ComboItem).value, ChartAxisTextFormat)
+            If Me.ComboAxisLabeDirection.SelectedIndex >= 0 Then .TextLayout = CType(CType(Me.ComboAxisLabeDirection.SelectedItem, ComboItem).value, ChartAxisTextLayout)
 
             ' Title ===========================================================================================
             .Title = Me.TextBoxAxisTitle.Text
