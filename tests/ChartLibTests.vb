@@ -186,6 +186,12 @@ Public Class ChartLibTests
             click(m.Key)
             Assert.Equal(m.Value, v.MouseMode)
         Next
+        ' Clicking the pushed mode button again releases it, back to the cursor.
+        click(ChartToolBar.CustomIcon.ZoomUp)
+        Dim zoomUp = tb.Buttons.Cast(Of ToolBarButton).Single(Function(b) b.ImageIndex = ChartToolBar.CustomIcon.ZoomUp)
+        zoomUp.Pushed = False
+        Member(tb, "OnButtonClick", New ToolBarButtonClickEventArgs(zoomUp))
+        Assert.Equal(ChartMouseMode.CursorMode, v.MouseMode)
 
         click(ChartToolBar.CustomIcon.Planar)
         Dim opened As Boolean = False
@@ -243,6 +249,11 @@ Public Class ChartLibTests
                                 End Sub)
         v.ViewerMenu.MenuItems(v.ViewerMenu.MenuItems.Count - 1).PerformClick()
         Assert.Equal(GetType(OptionDialog), shown)
+
+        ' A viewer with no layer yet offers the same items.
+        v = Viewer(Nothing)
+        Member(v, "SetViewerMenu")
+        Assert.Equal(New String() {"チャートレイヤーの追加", "クリアしてチャートレイヤーを作成", "共通設定"}, texts())
     End Sub
 
     ' Ticks a column under an axis row of ChartBaseSettingDialog's grid, as a click on its check box.
@@ -282,18 +293,32 @@ Public Class ChartLibTests
         Assert.Equal(ChartType.Line, layers(1).ChartType)
         Assert.Equal("name", layers(1).XCol)
         Assert.Equal("z", layers(1).YCol)
+
+        ' Setting a surface chart again offers and keeps its type.
+        v = Viewer(Setting(BaseSetting.BaseChartType.Surface, "x", "y", "z"))
+        v.ActiveObject = v.Blocks(0).Layers(0)
+        Answer(Of ChartBaseSettingDialog)(Sub(f) Press(Member(f, "Exec_Button")))
+        Assert.True(v.ShowActiveGroupDialog())
+        v.RedrawImmediate()
+        Assert.Equal(ChartType.Surface, v.Blocks(0).Layers(0).ChartType)
     End Sub
 
     <Fact>
     Public Sub OptionDialogWritesLegendAndTitle()
         Dim v = Viewer(Setting(BaseSetting.BaseChartType.Bar, "name", "y"))
+        Dim axis As ChartAxis = Nothing, min As Single
         Answer(Of OptionDialog)(Sub(f)
                                     DirectCast(Member(f, "CheckLegendVisible"), CheckBox).Checked = False
                                     DirectCast(Member(f, "TextLegendTitle"), TextBox).Text = "凡例タイトル"
                                     DirectCast(Member(f, "TextTitleString"), TextBox).Text = "売上"
+                                    ' A minimum that is no number keeps the axis's own.
+                                    Dim page As Object = Member(f, "_axisPages")(0)
+                                    axis = Member(page, "_axis") : min = axis.Min
+                                    DirectCast(Member(page, "TextMinValue"), TextBox).Text = "abc"
                                     DirectCast(Member(f, "ButtonOk"), Button).PerformClick()
                                 End Sub)
         v.ShowGeneralSettingDialog()
+        Assert.Equal(min, axis.Min)
         Assert.False(v.Blocks(0).Legend.Visible)
         Assert.Equal("凡例タイトル", v.Blocks(0).Legend.Title)
         Assert.Equal("売上", v.Blocks(0).Title.Caption)

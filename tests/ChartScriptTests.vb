@@ -8,13 +8,18 @@ Imports Xunit
 ' the tests), on a 015 sheet given to the ChartViewer as 012 gives it.
 Public Class ChartScriptTests
 
-    Private Shared Function Viewer(ByVal bs As BaseSetting) As ChartViewer
+    Private Shared Function Sheet() As ctlVmsDataViewer
         Dim dir As String = Path.Combine(Path.GetTempPath(), "chartscript")
         Directory.CreateDirectory(dir)
         Dim csv As String = Path.Combine(dir, "sheet.csv")
         File.WriteAllLines(csv, New String() {"name,kind,x,y", "a,p,1,10", "b,q,2.5,20", "a,p,4,30", "a,q,9,40", "b,q,10,50"})
         Dim ds As New ctlVmsDataViewer
         ds.loadObject(True, csv, "", "sheet", "", False, Nothing)
+        Return ds
+    End Function
+
+    Private Shared Function Viewer(ByVal bs As BaseSetting) As ChartViewer
+        Dim ds As ctlVmsDataViewer = Sheet()
         ' A script error's message box is closed at once, so a broken job fails instead of waiting.
         Dim closer As New Timer With {.Interval = 100, .Enabled = True}
         AddHandler closer.Tick, Sub()
@@ -55,6 +60,13 @@ Public Class ChartScriptTests
         Dim v = Viewer(Setting(BaseSetting.BaseChartType.Histgram, "x"))
         Dim shape = DirectCast(v.PrimitiveChartControl.Charts(0).Series(0), NShapeSeries)
         Assert.Equal(New Object() {2.0, 1.0, 0.0, 0.0, 2.0}, shape.YSizes.ToArray())
+
+        ' Bins by width 4 over 1 to 10 are each 4 wide; adjusted bins over one value don't overflow.
+        Dim byWidth = SummaryFilter.ApplyHistByWidth(Sheet(), "x", 4)
+        Assert.Equal(New Object() {1, 5, 9}, DirectCast(byWidth.GetOneCol(0), Array).Cast(Of Object).ToArray())
+        Assert.Equal(New Object() {5, 9, 13}, DirectCast(byWidth.GetOneCol(1), Array).Cast(Of Object).ToArray())
+        Dim oneValue = SummaryFilter.ApplyHist(Sheet(), "x", 5, True, False, 4, 4)
+        Assert.Equal(5, oneValue.GetOneCol(2).Length)
     End Sub
 
     <Fact>

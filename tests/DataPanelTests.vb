@@ -275,6 +275,11 @@ Public Class DataPanelTests
         Assert.Contains("pat1={""x"",""z""};" & vbLf & "result=sel( belong(table(""kind""),pat1) and table(""price"")>=2,table);", script)
         click(form, "Button2")
         Assert.Equal("C,D", column(panel.search_by_name("sales.行選択"), "name"))
+        ' A line with no 対象 adds no condition.
+        member(form, "UltraTabControl1").Tabs(0).Selected = True
+        rs.topLevelTable.Rows(1)("対象") = ""
+        click(form, "Button4")
+        Assert.Contains("result=sel( belong(table(""kind""),pat1),table);", CType(member(form, "RichTextBox1"), RichTextBox).Text)
     End Sub
 
     <Fact>

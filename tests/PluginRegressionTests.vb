@@ -123,6 +123,7 @@ Public Class PluginRegressionTests
         LearnerIfo009(2)
         Dim h = Drive("bd_linreg_matrix_test.clsStart", 3, {2S, 1S}, {Path.Combine(m_dir, "vdmNode2.result.vdt"), t}, "show", "FrmOKButton")
         Assert.Contains("filename=""" & t & """", h.Scripts.Single)
+        Assert.Contains(h.Messages, Function(m) m.EndsWith("paramFormCancelIsPushed False"))
         Dim opt = OptionFile(3)
         Assert.Contains("target_var" & vbTab & " 3", opt)
         Assert.Contains("exp_vars" & vbTab & " 1", opt)
