@@ -275,6 +275,15 @@ Public Class ChartLibTests
 
     <Fact>
     Public Sub ChartBaseSettingDialogTakesTypeAndColumns()
+        ' Setting a surface chart again offers and keeps its type. (It runs first: the dialog
+        ' offers the type last confirmed, which the other tests expect to be Line.)
+        Dim s = Viewer(Setting(BaseSetting.BaseChartType.Surface, "x", "y", "z"))
+        s.ActiveObject = s.Blocks(0).Layers(0)
+        Answer(Of ChartBaseSettingDialog)(Sub(f) Press(Member(f, "Exec_Button")))
+        Assert.True(s.ShowActiveGroupDialog())
+        s.RedrawImmediate()
+        Assert.Equal(ChartType.Surface, s.Blocks(0).Layers(0).ChartType)
+
         Dim v = Viewer(Nothing)
         Answer(Of ChartBaseSettingDialog)(Sub(f)
                                               Member(f, "GraphTypeCombo").Text = BaseSetting.GetBaseChartTypeStr(BaseSetting.BaseChartType.Line)
@@ -293,14 +302,6 @@ Public Class ChartLibTests
         Assert.Equal(ChartType.Line, layers(1).ChartType)
         Assert.Equal("name", layers(1).XCol)
         Assert.Equal("z", layers(1).YCol)
-
-        ' Setting a surface chart again offers and keeps its type.
-        v = Viewer(Setting(BaseSetting.BaseChartType.Surface, "x", "y", "z"))
-        v.ActiveObject = v.Blocks(0).Layers(0)
-        Answer(Of ChartBaseSettingDialog)(Sub(f) Press(Member(f, "Exec_Button")))
-        Assert.True(v.ShowActiveGroupDialog())
-        v.RedrawImmediate()
-        Assert.Equal(ChartType.Surface, v.Blocks(0).Layers(0).ChartType)
     End Sub
 
     <Fact>

@@ -18,15 +18,20 @@ Public Class ChartScriptTests
         Return ds
     End Function
 
+    ' A script error's message box is closed at once, so a broken job fails instead of waiting.
+    Private Shared Function Closer() As Timer
+        Dim timer As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If f.GetType.Name = "MessageBoxForm" Then f.Close()
+                                   Next
+                               End Sub
+        Return timer
+    End Function
+
     Private Shared Function Viewer(ByVal bs As BaseSetting) As ChartViewer
         Dim ds As ctlVmsDataViewer = Sheet()
-        ' A script error's message box is closed at once, so a broken job fails instead of waiting.
-        Dim closer As New Timer With {.Interval = 100, .Enabled = True}
-        AddHandler closer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                        If f.GetType.Name = "MessageBoxForm" Then f.Close()
-                                    Next
-                                End Sub
+        Dim closer As Timer = ChartScriptTests.Closer()
         Dim v As New ChartViewer
         v.Size = New Size(400, 300)
         v.DataSheet = ds
@@ -62,11 +67,13 @@ Public Class ChartScriptTests
         Assert.Equal(New Object() {2.0, 1.0, 0.0, 0.0, 2.0}, shape.YSizes.ToArray())
 
         ' Bins by width 4 over 1 to 10 are each 4 wide; adjusted bins over one value don't overflow.
-        Dim byWidth = SummaryFilter.ApplyHistByWidth(Sheet(), "x", 4)
-        Assert.Equal(New Object() {1, 5, 9}, DirectCast(byWidth.GetOneCol(0), Array).Cast(Of Object).ToArray())
-        Assert.Equal(New Object() {5, 9, 13}, DirectCast(byWidth.GetOneCol(1), Array).Cast(Of Object).ToArray())
-        Dim oneValue = SummaryFilter.ApplyHist(Sheet(), "x", 5, True, False, 4, 4)
-        Assert.Equal(5, oneValue.GetOneCol(2).Length)
+        Using c = Closer()
+            Dim byWidth = SummaryFilter.ApplyHistByWidth(Sheet(), "x", 4)
+            Assert.Equal(New Object() {1, 5, 9}, DirectCast(byWidth.GetOneCol(0), Array).Cast(Of Object).ToArray())
+            Assert.Equal(New Object() {5, 9, 13}, DirectCast(byWidth.GetOneCol(1), Array).Cast(Of Object).ToArray())
+            Dim oneValue = SummaryFilter.ApplyHist(Sheet(), "x", 5, True, False, 4, 4)
+            Assert.Equal(5, oneValue.GetOneCol(2).Length)
+        End Using
     End Sub
 
     <Fact>
