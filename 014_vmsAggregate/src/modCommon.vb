@@ -147,30 +147,30 @@ Module modCommon
         Dim callbackByteCnt As Long = 0
         Dim rowCnt As Integer = 0
         Try
-        wEnc = New System.IO.StreamWriter(outputFile, False, outputEnc)
-        While Not rEnc.EndOfStream
-            s = rEnc.ReadLine()
-            ' Counts only the line text, without line terminators or a byte-order mark, so the
-            ' percentage runs slightly low.
-            readByte += inputEnc.GetByteCount(s)
-            wEnc.WriteLine(s)
-            If Not callback Is Nothing Then
-                ' callbackByteCnt starts at 0, so the first line always reports. A callbackByte of
-                ' 0 reports every line.
-                If readByte >= callbackByteCnt Then
-                    callback(CType(readByte / maxSz * 100, Double))
-                    callbackByteCnt += callbackByte
+            wEnc = New System.IO.StreamWriter(outputFile, False, outputEnc)
+            While Not rEnc.EndOfStream
+                s = rEnc.ReadLine()
+                ' Counts only the line text, without line terminators or a byte-order mark, so the
+                ' percentage runs slightly low.
+                readByte += inputEnc.GetByteCount(s)
+                wEnc.WriteLine(s)
+                If Not callback Is Nothing Then
+                    ' callbackByteCnt starts at 0, so the first line always reports. A callbackByte of
+                    ' 0 reports every line.
+                    If readByte >= callbackByteCnt Then
+                        callback(CType(readByte / maxSz * 100, Double))
+                        callbackByteCnt += callbackByte
+                    End If
                 End If
-            End If
-            rowCnt += 1
-            ' A negative outputRowNum copies every line. A value of 0 still copies one line,
-            ' because the check runs after the write.
-            If outputRowNum >= 0 Then
-                If rowCnt >= outputRowNum Then
-                    Exit While
+                rowCnt += 1
+                ' A negative outputRowNum copies every line. A value of 0 still copies one line,
+                ' because the check runs after the write.
+                If outputRowNum >= 0 Then
+                    If rowCnt >= outputRowNum Then
+                        Exit While
+                    End If
                 End If
-            End If
-        End While
+            End While
         Finally
             rEnc.Close()
             If wEnc IsNot Nothing Then wEnc.Close()
