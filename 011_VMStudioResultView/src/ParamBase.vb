@@ -52,7 +52,6 @@ Public Class ParamBase
             m_tabControl.TabPages.RemoveAt(0)
             oldPage.Dispose()
         Loop
-        m_tabControl.TabPages.Clear()
         ' The setting is kept by reference. The pages write into this same object, which
         ' GetLayerSetting hands back to the dialog.
         m_layerSetting = layerSetting 'この値をそのまま使用する
