@@ -323,6 +323,12 @@ Public Class ChartLibTests
         Assert.False(v.Blocks(0).Legend.Visible)
         Assert.Equal("凡例タイトル", v.Blocks(0).Legend.Title)
         Assert.Equal("売上", v.Blocks(0).Title.Caption)
+        ' A title position alone is drawn at the next redraw, and a border of half a point keeps its width.
+        Dim x As ChartAxis = v.Blocks(0).Axes(1)
+        x.Redraw() : x.TitlePosition = 50 : x.Redraw()
+        Assert.Equal(50.0F, Math.Abs(Member(x, "NevronAxis").TitleText.Offset.X) + Math.Abs(Member(x, "NevronAxis").TitleText.Offset.Y))
+        x.BorderWidth = 0.5F : x.Redraw()
+        Assert.Equal(0.5F, Member(x, "NevronAxis").InnerTickLine.Width)
     End Sub
 
     <Fact>
@@ -356,6 +362,14 @@ Public Class ChartLibTests
             If c(0) = BaseSetting.BaseChartType.Bar Then Assert.Equal(55, layer.PropertyBag.Hash(BarSetting.Key_BarWidth))
             v.Dispose()
         Next
+        ' A dialog set again with a layer of the same type shows and writes back that layer's values.
+        Dim dialog As New Parameter
+        For Each width In {30, 70}
+            dialog.SetLayer(New BLayer With {.propList = New Hashtable From {{LayerSettingBase.Key_ChartType, ChartType.Bar}, {BarSetting.Key_BarWidth, width}}}, Nothing)
+        Next
+        Answer(Of Parameter)(Sub(f) Press(Member(f, "ExecButton")))
+        dialog.ShowDialog()
+        Assert.Equal(70, dialog.Layer.propList(BarSetting.Key_BarWidth))
     End Sub
 
     <Fact>

@@ -19,7 +19,7 @@ Public Class ChartAxis
     Private _style As ChartAxisStyle = ChartAxisStyle.Line
     Private _width As Single
     Private _color As Color = Drawing.Color.Black
-    Private _borderWidth As Integer
+    Private _borderWidth As Single
     Private _borderColor As Color = Drawing.Color.Black
     Private _textFormat As ChartAxisTextFormat
     Private _textLayout As ChartAxisTextLayout
@@ -542,6 +542,7 @@ Public Class ChartAxis
         End Get
         Set(ByVal value As Single)
             _TitlePosition = value
+            _changed = True
         End Set
     End Property
     <DefaultValue(0)> _

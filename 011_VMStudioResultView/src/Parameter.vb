@@ -59,6 +59,9 @@ Public Class Parameter
         If Not m_isInitialized Then
             initialize()
         End If
+        ' A panel from an earlier call holds that layer's values, so it is dropped before this
+        ' layer is copied and shown.
+        If Not m_paramPanel Is Nothing Then m_paramPanel.Dispose() : m_paramPanel = Nothing
 
         ' The source entries are merged into m_layer, which is never cleared. Keys from a
         ' layer passed in an earlier call stay unless this layer overwrites them.
@@ -87,8 +90,10 @@ Public Class Parameter
         End If
         Dim ct_str As String = getChartTypeString(ct)
         ' Setting Text raises TextChanged, which builds the parameter panel through
-        ' switchParamPanel, even though the combo itself is hidden.
+        ' switchParamPanel, even though the combo itself is hidden. The same text raises none, so
+        ' the panel that SetLayer dropped is then built here.
         ChartTypeCombo.Text = ct_str
+        If m_paramPanel Is Nothing Then ChartTypeCombo_TextChanged(ChartTypeCombo, EventArgs.Empty)
         Me.Text = String.Format("{0}の設定ダイアログ", ct_str)
 
     End Sub
