@@ -149,8 +149,17 @@ Public Class ResultFormTests
                         b.Pushed = pushed
                         GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tb, {New ToolBarButtonClickEventArgs(b)})
                     End Sub
+        Dim split As Integer = v.SplitterPosition
         click(ChartToolBar.CustomIcon.SettingBack, True)
         Assert.False(v.GetPanel().Visible)
+        ' Chart-only straight to sheet-only and back shows the side asked for, and both come back at the old split.
+        v.ChangeViewMode(ViewMode.showOnlySheet)
+        Assert.True(v.GetPanel().Visible)
+        v.ChangeViewMode(ViewMode.showOnlyChart)
+        Assert.True(v.GetChartSet().Visible)
+        v.ChangeViewMode(ViewMode.showBoth)
+        Assert.Equal(split, v.SplitterPosition)
+        v.ChangeViewMode(ViewMode.showOnlyChart)
         click(ChartToolBar.CustomIcon.SettingBack, False)
         Assert.True(v.GetPanel().Visible)
         click(ChartToolBar.CustomIcon.Info, True)

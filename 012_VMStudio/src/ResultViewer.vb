@@ -520,13 +520,16 @@ Public Class ResultViewer
             Return
         End If
         If mode = ViewMode.showOnlyChart Then
-            ' The current position is saved before collapsing so that showBoth can restore it.
-            m_spPos = m_splitter.SplitPosition
+            ' The current position is saved before collapsing so that showBoth can restore it. Coming
+            ' from sheet-only, the position saved then is kept.
+            If m_mode <> ViewMode.showOnlySheet Then m_spPos = m_splitter.SplitPosition
             ' MinExtra drops to 0 so the splitter can reach the edge; showBoth puts it back to 5.
             m_splitter.MinExtra = 0
             m_splitter.SplitPosition = 0
             m_splitter.Enabled = False
             m_dvp.Visible = False
+            m_cvc.Visible = True
+            m_toolbar.Visible = True
             ' Keeps the toolbar toggle in step when this mode is entered through the chart set's
             ' delegate instead of the button.
             If Not Me.m_dataAreaVisibleButton.Pushed Then
@@ -534,7 +537,8 @@ Public Class ResultViewer
             End If
         ElseIf mode = ViewMode.showOnlySheet Then
             m_splitter.MinExtra = 0
-            m_spPos = m_splitter.SplitPosition
+            If m_mode <> ViewMode.showOnlyChart Then m_spPos = m_splitter.SplitPosition
+            m_dvp.Visible = True
             m_cvc.Visible = False
             m_toolbar.Visible = False
             m_splitter.SplitPosition = ViewPanel.Width
