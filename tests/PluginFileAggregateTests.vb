@@ -24,7 +24,7 @@ Public Class PluginFileAggregateTests
 
     ''' <summary>The steps that browse to folder and take the first entry the dialog lists there.</summary>
     Private Function Browse(folder As String) As String()
-        Return {"ButtonRef", "ComboBoxShowFolder=" & Path.Combine(m_dir, folder), "ButtonMove", "ButtonOK"}
+        Return {"ButtonRef", "ComboBoxShowFolder=" & m_dir & "/" & folder, "ButtonMove", "ButtonOK"}
     End Function
 
     Private Function NodeFile(name As String) As String()
@@ -45,9 +45,11 @@ Public Class PluginFileAggregateTests
         Put("pick/data/feb.summary.vdt", "n" & vbLf & "2")
         Put("other/bad.vdt", "shop,qty" & vbLf & "A,3")
         Put("none/txt/readme.txt", "x")
-        Dim steps As New List(Of String) From {"ButtonOK", "ButtonRef", "ComboBoxShowFolder=" & Path.Combine(m_dir, "missing"), "ButtonMove", "ButtonCancel"}
+        ' The dialog reopens on the root it was left at, and takes a path with a doubled separator.
+        Dim steps As New List(Of String) From {"ButtonOK", "ButtonRef", "ComboBoxShowFolder=" & Path.Combine(m_dir, "missing"), "ButtonMove", "ButtonCancel",
+                                               "ButtonRef", "ComboBoxShowFolder=/", "ButtonMove", "ButtonCancel"}
         steps.AddRange(Browse("none"))
-        steps.AddRange(Browse("pick"))
+        steps.AddRange(Browse("/pick"))
         steps.AddRange(Browse("other"))
         steps.AddRange({"ButtonOK", "TreeView1:1,Delete", "ButtonOK"})
         Dim h = Drive("bd_file2list.clsStart", 8, {}, "show", steps.ToArray)

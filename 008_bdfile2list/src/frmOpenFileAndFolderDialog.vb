@@ -34,7 +34,7 @@ Public Class frmOpenFileAndFolderDialog
     Public m_startDirectory As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
 
     'ちらつき防止用API
-    Public Declare Ansi Function LockWindowUpdate Lib "user32" (ByVal hWnd As Long) As Long
+    Public Declare Ansi Function LockWindowUpdate Lib "user32" (ByVal hWnd As IntPtr) As Integer
 
     ''' <summary>
     ''' ダイアログの表示
@@ -364,6 +364,10 @@ Public Class frmOpenFileAndFolderDialog
         For Each pLayer In pathLayers
 
             '比較対象内にpLayerが含まれているか？
+            ' A doubled separator gives an empty segment, which is skipped. A folder the tree does
+            ' not hold, such as one skipped as inaccessible, ends the walk at the last one found.
+            If pLayer = "" Then Continue For
+            If compareWith.IndexOfKey(pLayer) < 0 Then Exit For
             selectedNode = compareWith.Item(compareWith.IndexOfKey(pLayer))
 
             '含まれていればそのノードを展開
@@ -373,6 +377,8 @@ Public Class frmOpenFileAndFolderDialog
             ' must come before the next lookup.
             compareWith = selectedNode.Nodes
         Next
+        ' No drive holds the path, as with a network path.
+        If selectedNode Is Nothing Then Return selectedNode
 
         'ListViewを更新
         updateListView(selectedNode)
@@ -655,6 +661,9 @@ Public Class frmOpenFileAndFolderDialog
         'それぞれのフォルダを展開
         For Each pLayer In pathLayers
             'nodeを格納してValue変更が反映されるようにする
+            ' A folder that is gone, or the empty segment after a root's backslash, ends the
+            ' expansion at the last folder found.
+            If nodes.Item(pLayer) Is Nothing Then Exit For
             selectedNode = nodes.Item(pLayer)
             selectedNode.Expand()
 

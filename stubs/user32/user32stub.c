@@ -1,3 +1,3 @@
 /* Stands in for user32's LockWindowUpdate, which Mono lacks (008 frmOpenFileAndFolderDialog).
    Mapped to by 008's bdfile2list.dll.config; built by bdfile2list.vbproj. Nothing to lock: reports success. */
-long long LockWindowUpdate(long long hWnd) { return 1; }
+int LockWindowUpdate(void *hWnd) { return 1; }
